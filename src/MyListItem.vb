@@ -1,0 +1,30 @@
+Public Class MyListItem
+    Private m_Text As String
+    Private m_ItemData As Integer
+
+    Public Sub New(ByVal Text As String, ByVal ItemData As Integer)
+        m_Text = Text
+        m_ItemData = ItemData
+    End Sub
+    Public Property Text() As String
+        Get
+            Return m_Text
+        End Get
+        Set(ByVal Value As String)
+            m_Text = Value
+        End Set
+    End Property
+
+    Public Property ItemData() As Integer
+        Get
+            Return m_ItemData
+        End Get
+        Set(ByVal Value As Integer)
+            m_ItemData = Value
+        End Set
+    End Property
+
+    Public Overrides Function ToString() As String
+        Return m_Text
+    End Function
+End Class
