@@ -469,7 +469,7 @@ Public Class FrmHauptform
                 If FTPUserName <> "" And FTPPasswort <> "" And FTPURLPath <> "" Then
                     If UseUpdateSystem Then
                         If TestInternetConnection() Then
-                            If (MyAutoUpdate.CheckNewVersion(CommandLine, FTPURLPath)) Then
+                            If (MyAutoUpdate.Update(CommandLine, FTPURLPath)) Then
                                 UpdateMyVersion = True
                                 'System updaten
 
@@ -589,6 +589,7 @@ Public Class FrmHauptform
         columns2.Clear()
         columns2.Add("Information").Width = ListView1.Width - LVScroll
 
+        If StartMinimized Then Me.WindowState = FormWindowState.Minimized
         Me.Show()
 
 
@@ -944,6 +945,7 @@ Public Class FrmHauptform
     End Sub
 
     Private Sub StartDatevTimer(myOn As Boolean)
+        DatevTimerStartet = myOn
         If myOn Then
             ButtonTimerDatev.Text = "Stoppe Timer"
             DatevMinuten = 0
@@ -959,6 +961,7 @@ Public Class FrmHauptform
     End Sub
 
     Private Sub StartImportTimer(myOn As Boolean)
+        ImportTimerStartet = myOn
         If myOn Then
             ButtonTimerImport.Text = "Stoppe Timer"
             ImportMinuten = 0
@@ -1087,8 +1090,8 @@ Public Class FrmHauptform
             Me.StartSyncing(True)
             DatevMinuten = 0
             DatevSekunden = 0
-            ' The countdown restarts only when DatevTimerStartet is True. Otherwise the timer
-            ' stays off after this run.
+            ' The countdown restarts while the timer is switched on (DatevTimerStartet), until
+            ' "Stoppe Timer".
             If DatevTimerStartet Then
                 StartDatevTimer(True)
             End If

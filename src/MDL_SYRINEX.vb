@@ -10,7 +10,7 @@ Module MDL_SYRINEX
     ''' "Rechnung" and number 1234, "{Tbl_AuftragArt.Bezeichnung}_{TBL_Auftrag.Vorgangsnummer}"
     ''' gives "Rechnung_1234.pdf".
     ''' </summary>
-    Public Function Generate_FileName(Vorlage As String, DZ) As String
+    Public Function Generate_FileName(Vorlage As String, DZ As OdbcDataReader) As String
 
         Dim myAuftragArt = SYRINEX_Get_AutragArten(DZ("Art"))
 

@@ -125,6 +125,7 @@ Public Module MainModul
 
         IniFileName = AddBackslash(sfI, "\") & "system.ini"
         LogFileName = AddBackslash(sfI, "\") & "error.txt"
+        UpdateLogFileName = AddBackslash(sfI, "\") & "update.txt"
         IniFileSYRINEX = AddBackslash(sfI, "\") & "myafs.atd"
 
 
@@ -149,6 +150,7 @@ Public Module MainModul
             cSetting = Encrypt("0")
             erg = CreateRegistryString("ImportCode", cSetting)
         End If
+        TCount = Val(Decrypt(cSetting))
 
         cSetting = Get_InI("Settings", "ImportValue", "", "")
         If cSetting = "" Then
@@ -157,6 +159,8 @@ Public Module MainModul
         Else
             cSetting = Get_InI("Settings", "ImportValue", "", "")
         End If
+        ' The processed-records counter continues from the larger of its two stored copies.
+        TCount = Math.Max(TCount, CLng(Val(Decrypt(cSetting))))
 
         ' A missing Darkmode key reads as "1", so dark mode is on by default.
         If Get_InI("Settings", "Darkmode", "1", "") = 1 Then

@@ -184,4 +184,47 @@ Module MdlFileSystem
         End If
         Return Erg
     End Function
+    ''' <summary>
+    ''' Appends Zeichen unless Path already ends with it.
+    ''' </summary>
+    Public Function AddBackslash(Path As String, Zeichen As String) As String
+        If Path.EndsWith(Zeichen) Then Return Path
+        Return Path & Zeichen
+    End Function
+
+    ''' <summary>
+    ''' The extension with its dot, e.g. ".pdf".
+    ''' </summary>
+    Public Function Get_FileExstension(File As String) As String
+        Return System.IO.Path.GetExtension(File)
+    End Function
+
+    Public Function CreateFolder(Path As String) As Boolean
+        Try
+            IO.Directory.CreateDirectory(Path)
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The full path of Name in Folder (the program folder when Folder is ""), else "".
+    ''' </summary>
+    Public Function SearchForFile(Name As String, Folder As String) As String
+        If Folder = "" Then Folder = Application.StartupPath
+        Dim Datei As String = AddBackslash(Folder, "\") & Name
+        If File_Exist(Datei) Then Return Datei
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' The per-user settings folder PKtName under the application data, created when missing; ""
+    ''' on failure.
+    ''' </summary>
+    Public Function CreateApplicationIniPath() As String
+        Dim Pfad As String = AddBackslash(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "\") & PKtName
+        If CreateFolder(Pfad) Then Return Pfad
+        Return ""
+    End Function
 End Module

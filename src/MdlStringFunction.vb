@@ -249,4 +249,27 @@ Module MdlStringFunction
         VorNullen = lzRtn
     End Function
 
+    Public Function RightStrg(Text As String, Length As Integer) As String
+        Return Right(Text, Length)
+    End Function
+
+    ''' <summary>
+    ''' Two decimals with a point and no grouping, e.g. "119.00", as the DATEV XML wants.
+    ''' </summary>
+    Public Function FormatiereBetrag(Value As Object) As String
+        Return CDbl(Value).ToString("0.00", Globalization.CultureInfo.InvariantCulture)
+    End Function
+
+    ''' <summary>
+    ''' The date in the .NET format myFormat, "" when myValue is no date.
+    ''' </summary>
+    Public Function FormatiereDatum(myValue As Object, myFormat As String) As String
+        If Not IsDate(myValue) Then Return ""
+        Return CDate(myValue).ToString(myFormat)
+    End Function
+
+    Public Function FormatiereZeit(myFormat As String) As String
+        Return Now.ToString(myFormat)
+    End Function
+
 End Module

@@ -316,7 +316,7 @@ Module mdlDatabase
             Else
                 ' Builds a #month/day/year# literal from the parsed date, month first and without
                 ' leading zeros.
-                DaoDat = "#" & Month(CDate(Datum)) & "/" & Day(CDate(Datum)) & "/" & Year(CDate(Datum)) & "#"
+                DaoDat = "#" & Month(CDate(Datum)) & "/" & DateAndTime.Day(CDate(Datum)) & "/" & Year(CDate(Datum)) & "#"
             End If
         Else
             ' An unparsable or empty date gives the SQL keyword Null, not a quoted string.
@@ -445,5 +445,11 @@ Module mdlDatabase
                 TestOdbcConnection = False
             End Try
         End If
+    End Function
+    ''' <summary>
+    ''' One "?" per field of a list such as "[a],[b],[c]", comma separated.
+    ''' </summary>
+    Public Function CreateInsertSQLStrg(FieldList As String) As String
+        Return String.Join(",", Enumerable.Repeat("?", Split(FieldList, ",").Length))
     End Function
 End Module

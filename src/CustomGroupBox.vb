@@ -1,0 +1,3 @@
+Public Class CustomGroupBox
+    Inherits GroupBox
+End Class

@@ -1,0 +1,3 @@
+Public Class ListViewExtended
+    Inherits ListView
+End Class
