@@ -653,8 +653,10 @@ Public Class FrmHauptform
         RunImportConnectionStrg = Test_ImportConnection()
         If RunImportConnectionStrg <> "" Then
             ButtonTimerImport.Enabled = True
+            Button2.Enabled = True
         Else
             ButtonTimerImport.Enabled = False
+            Button2.Enabled = False
         End If
 
         Reset()
