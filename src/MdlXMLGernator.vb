@@ -860,7 +860,7 @@ Module MdlXMLGernator
                             For I As Integer = 2 To 0 Step -1
                                 If aAUftrag(I) > 0 Then
                                     xmSettings.WriteStartElement("tax_line")
-                                    xmSettings.WriteAttributeString("tax", "19.00")
+                                    xmSettings.WriteAttributeString("tax", FormatiereBetrag(arrTax(I)))
                                     xmSettings.WriteAttributeString("net_price_line_amount", FormatiereBetrag(aAUftrag(I)))
                                     xmSettings.WriteAttributeString("gross_price_line_amount", FormatiereBetrag(aAUftrag_Tax(I)))
                                     xmSettings.WriteAttributeString("tax_amount", FormatiereBetrag(aAUftragEpos(I)))

@@ -9,7 +9,8 @@
  *   statements: TOP n becomes LIMIT n at the end, 'True'/'False' become 1/0,
  *               Format(x,'dd-MM-yyyy') becomes DATE_FORMAT(x,'%d-%m-%Y'), and
  *               INFORMATION_SCHEMA views are limited to the current database, as on SQL Server.
- * Only the ANSI entry points are exported; unixODBC converts the wide calls Mono makes.
+ * Only the ANSI entry points are exported; unixODBC converts the wide calls Mono makes to
+ * Latin-1, so the session talks Latin-1 too.
  */
 #include <ctype.h>
 #include <dlfcn.h>
@@ -124,7 +125,7 @@ SQLRETURN SQL_API SQLDriverConnect(SQLHDBC c, SQLHWND w, SQLCHAR *in, SQLSMALLIN
         snprintf(mine, sizeof mine, "SERVER=%s;PORT=%s;UID=%s;PWD={%s};", server, port ? port : "3306", uid, pwd);
     }
     snprintf(mine + strlen(mine), sizeof mine - strlen(mine),
-             "DATABASE=%s;OPTION=3;CHARSET=utf8mb4;InitStmt={SET SESSION sql_mode='MSSQL'}", database);
+             "DATABASE=%s;OPTION=3;CHARSET=latin1;InitStmt={SET SESSION sql_mode='MSSQL'}", database);
     if (!f)
         f = real("SQLDriverConnect");
     return f ? f(c, w, (SQLCHAR *)mine, SQL_NTS, out, outl, outn, SQL_DRIVER_NOPROMPT) : SQL_ERROR;

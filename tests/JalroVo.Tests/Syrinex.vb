@@ -18,7 +18,7 @@ Friend Module Syrinex
         Write_INI("Database", "Windowsanmeldung", "0", "")
         Ui.Sql("INSERT INTO Mandant (Mandant, Firma1, Strasse, Plz, Ort, Zusatz2) VALUES (1, 'Muster GmbH', 'Hauptstr. 1', '10115', 'Berlin', '[MANDANT]" & vbCrLf & "EMAILFILENAME=" & Vorlage & vbCrLf & "Versand_MWST=1" & vbCrLf & "')")
         Ui.Sql("INSERT INTO Auftrag_Art VALUES (4, 'Rechnung')")
-        Ui.Sql("INSERT INTO MWST VALUES (1, 16, '2020-07-01', 19, '2021-01-01', 19), (2, 5, '2020-07-01', 7, '2021-01-01', 7), (3, 0, '2020-01-01', 0, '2021-01-01', 0)")
+        Ui.Sql("INSERT INTO MWST VALUES (1, 19, '2020-07-01', 16, '2021-01-01', 19), (2, 7, '2020-07-01', 5, '2021-01-01', 7), (3, 0, '2020-01-01', 0, '2021-01-01', 0)")
         Ui.Sql("INSERT INTO Artikel VALUES (1, '1001', 'Schraube', 1, 1, 1), (2, '1002', 'Buch', 2, 1, 1)")
         Ui.Sql("INSERT INTO Warengruppe VALUES (1, 'Waren')")
         Ui.Sql("INSERT INTO Adressen (Adresse, Nummer, Firma1, Strasse, PLZ, Ort, Zahlungskondition) VALUES (1, 10000, 'Kunde AG', 'Weg 2', '20095', 'Hamburg', '14 Tage')")

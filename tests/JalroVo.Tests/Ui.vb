@@ -59,7 +59,12 @@ Friend Module Ui
     ''' <summary>Answers the open message box, keeping its text.</summary>
     Private Sub Beantworten(sender As Object, e As EventArgs)
         For Each Fenster As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Fenster.GetType().Name = "MessageBoxForm" Then
+            If TypeOf Fenster Is FrmSelectDatabase Then
+                ' Picks the import database, as a user would.
+                Dim Liste = CType(Fenster, FrmSelectDatabase).ListBox1
+                Liste.SelectedIndex = Liste.FindStringExact("syrinex_import")
+                Fenster.DialogResult = DialogResult.OK
+            ElseIf Fenster.GetType().Name = "MessageBoxForm" Then
                 Dim Feld = Fenster.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Meldungen.Add(CStr(Feld.GetValue(Fenster)))
                 Fenster.DialogResult = Antwort
