@@ -9,7 +9,7 @@ Public Class FrmAFStoDatev
             ' Settings are written first, so the check below reads the stored INI values rather
             ' than the text boxes.
             Save_Mandant(ComboBox2.SelectedIndex, SyncServerTyp, False)
-            Call Check_Mandant(ComboBox2.SelectedIndex, True)
+            Call Check_Mandant(ComboBox2.SelectedIndex, False)
         End If
     End Sub
     ''' <summary>

@@ -64,6 +64,8 @@ Friend Module Ui
                 Dim Liste = CType(Fenster, FrmSelectDatabase).ListBox1
                 Liste.SelectedIndex = Liste.FindStringExact("syrinex_import")
                 Fenster.DialogResult = DialogResult.OK
+            ElseIf TypeOf Fenster Is FrmSelectDB Then
+                Fenster.DialogResult = DialogResult.Cancel
             ElseIf Fenster.GetType().Name = "MessageBoxForm" Then
                 Dim Feld = Fenster.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                 Meldungen.Add(CStr(Feld.GetValue(Fenster)))
