@@ -49,4 +49,53 @@ Public Class ImportTests
                End Sub)
     End Sub
 
+    ''' <summary>A row without a numeric key creates no order, a row without a price no position.</summary>
+    <Fact>
+    Public Sub NonNumericKeyOrPrice_CreatesNothing()
+        Ui.Run(Sub()
+                   Syrinex.Leeren()
+                   ImportTabelle()
+                   Ui.Sql("UPDATE importauftrag SET Schluessel = NULL WHERE Schluessel = 8", ImportOdbc)
+                   Ui.Sql("UPDATE importauftrag SET Preis = NULL WHERE Bezeichnung = 'Buch'", ImportOdbc)
+                   Dim Haupt = Syrinex.Hauptform()
+                   Haupt.ListView2.Items.Clear()
+                   Haupt.Button2.PerformClick()
+                   Dim Nummer = CInt(Haupt.ListView2.Items.Cast(Of ListViewItem).Single().Tag)
+                   Assert.Equal(1L, CLng(Ui.Wert("SELECT COUNT(*) FROM Positionen WHERE Auftrag = " & Nummer)))
+                   Assert.Equal(1L, CLng(Ui.Wert("SELECT COUNT(*) FROM importauftrag WHERE Offen = 1 AND Schluessel IS NULL", ImportOdbc)))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub UpdateQuelle_WritesJaAsTrueAndAnythingElseAsFalse()
+        Ui.Run(Sub()
+                   ImportTabelle()
+                   Syrinex.Hauptform()
+                   RunImportConnectionStrg = Test_ImportConnection()
+                   Assert.True(Update_Quelle("importauftrag", "Schluessel", "7", "Erledigt", "Ja"))
+                   Assert.True(Update_Quelle("importauftrag", "Schluessel", "8", "Erledigt", "nein"))
+                   Assert.False(Update_Quelle("importauftrag", "Schluessel", "x", "Erledigt", "Ja"))
+                   Assert.Equal("7:1,7:1,8:0,9:0", Ui.Wert("SELECT GROUP_CONCAT(Schluessel, ':', Erledigt + 0 ORDER BY ID) FROM importauftrag", ImportOdbc))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Timer_RunsTheImportAndCountsDownAgainUntilStopped()
+        Ui.Run(Sub()
+                   Syrinex.Leeren()
+                   ImportTabelle()
+                   Dim Haupt = Syrinex.Hauptform()
+                   Haupt.MyInterVal = 0
+                   Haupt.ButtonTimerImport.PerformClick()
+                   Wait(2500)
+                   Assert.Equal(2L, CLng(Ui.Wert("SELECT COUNT(*) FROM Auftrag")))
+                   Assert.Equal("Stoppe Timer", Haupt.ButtonTimerImport.Text)
+                   Assert.True(Haupt.TimerImport.Enabled)
+                   Haupt.ButtonTimerImport.PerformClick()
+                   Assert.Equal("Starte Timer", Haupt.ButtonTimerImport.Text)
+                   Assert.False(Haupt.TimerImport.Enabled)
+                   Haupt.MyInterVal = 15
+               End Sub)
+    End Sub
+
 End Class

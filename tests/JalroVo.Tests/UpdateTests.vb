@@ -1,0 +1,50 @@
+Imports System.Net
+Imports System.Threading
+
+''' <summary>The update check against update files served from 127.0.0.1.</summary>
+Public Class UpdateTests
+
+    ''' <summary>Serves update_syrinex_import.dat with Version and AutoUpdate.exe until stopped.</summary>
+    Private Shared Function Server(Version As String) As HttpListener
+        Dim Port As Integer = New Random().Next(20000, 40000)
+        Dim Listener As New HttpListener()
+        Listener.Prefixes.Add("http://127.0.0.1:" & Port & "/")
+        Listener.Start()
+        Dim Faden As New Thread(Sub()
+                                    Try
+                                        Do
+                                            Dim Kontext = Listener.GetContext()
+                                            Dim Inhalt = Text.Encoding.ASCII.GetBytes(If(Kontext.Request.Url.AbsolutePath.EndsWith(".dat"), Version & "|JalroVo.zip", "MZ"))
+                                            Kontext.Response.OutputStream.Write(Inhalt, 0, Inhalt.Length)
+                                            Kontext.Response.Close()
+                                        Loop
+                                    Catch ex As Exception
+                                    End Try
+                                End Sub) With {.IsBackground = True}
+        Faden.Start()
+        Return Listener
+    End Function
+
+    <Fact>
+    Public Sub NewerVersion_AsksAndOnNoRemovesTheDownload_SameVersionStartsNormally()
+        Ui.Run(Sub()
+                   FTPUserName = Encrypt("update")
+                   FTPPasswort = Encrypt("geheim")
+                   Dim Programm = Path.Combine(Application.StartupPath, "AutoUpdate.exe")
+                   For Each Fall In {("99.0.0", True), (Application.ProductVersion, False)}
+                       Dim Listener = Server(Fall.Item1)
+                       Try
+                           Ui.Meldungen.Clear()
+                           Ui.Antwort = DialogResult.No
+                           Dim Befehl As String = ""
+                           Assert.False(New AutoUpdate().Update(Befehl, Listener.Prefixes.First()))
+                           Assert.Equal(Fall.Item2, Ui.Meldungen.Contains("Es liegt ein Update vor, soll das Update durchgeführt werden?"))
+                           Assert.False(File.Exists(Programm))
+                       Finally
+                           Listener.Stop()
+                       End Try
+                   Next
+               End Sub)
+    End Sub
+
+End Class
