@@ -379,7 +379,8 @@ Public Class FrmHauptform
                 Catch ex As Exception
 
                 End Try
-                Application.Exit()
+                ' Closing the main form ends Application.Run; Application.Exit here would raise
+                ' this Closing again and ask once more.
             Else
                 e.Cancel = True
             End If

@@ -120,7 +120,7 @@ SQLRETURN SQL_API SQLDriverConnect(SQLHDBC c, SQLHWND w, SQLCHAR *in, SQLSMALLIN
         *port++ = 0;
     if (!strcasecmp(trusted, "Yes")) {
         struct passwd *me = getpwuid(getuid());
-        snprintf(mine, sizeof mine, "SERVER=localhost;UID=%s;", me ? me->pw_name : "root");
+        snprintf(mine, sizeof mine, "SERVER=localhost;SOCKET=/run/mysqld/mysqld.sock;UID=%s;", me ? me->pw_name : "root");
     } else {
         snprintf(mine, sizeof mine, "SERVER=%s;PORT=%s;UID=%s;PWD={%s};", server, port ? port : "3306", uid, pwd);
     }
