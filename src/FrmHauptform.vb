@@ -475,6 +475,7 @@ Public Class FrmHauptform
                                 'System updaten
 
                                 Application.Exit()
+                                Exit Sub
                             End If
                         End If
                     End If

@@ -6,7 +6,10 @@ Public Class UpdateTests
 
     ''' <summary>Serves update_syrinex_import.dat with Version and AutoUpdate.exe until stopped.</summary>
     Private Shared Function Server(Version As String) As HttpListener
-        Dim Port As Integer = New Random().Next(20000, 40000)
+        Dim Frei As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        Frei.Start()
+        Dim Port As Integer = CType(Frei.LocalEndpoint, IPEndPoint).Port
+        Frei.Stop()
         Dim Listener As New HttpListener()
         Listener.Prefixes.Add("http://127.0.0.1:" & Port & "/")
         Listener.Start()
