@@ -1,7 +1,7 @@
 Imports System.Data.Odbc
 
 ''' <summary>
-''' Lists the databases of an import server and returns the chosen name.
+''' Lists the databases of an import server and returns the chosen name, in FrmSelectDB's list.
 ''' </summary>
 Public Class FrmSelectDatabase
 
@@ -18,7 +18,7 @@ Public Class FrmSelectDatabase
         Catch ex As Exception
             MessageBox.Show(ex.Message, PKtName)
         End Try
-        Return FrmSelectDB.Auswahl(ShowDialog(), ListBox1, Datenbank)
+        Return Auswahl(ShowDialog(), ListBox1, Datenbank)
     End Function
 
 End Class

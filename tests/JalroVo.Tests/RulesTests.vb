@@ -5,6 +5,7 @@ Public Class RulesTests
 
     <Fact>
     Public Sub IniFiles_FollowWindowsRules()
+        Ui.Run(Sub() Directory.CreateDirectory(Ui.Einstellungen))
         Dim Datei As New INIDatei With {.Pfad = Path.Combine(Ui.Einstellungen, "regeln.ini")}
         File.WriteAllText(Datei.Pfad, "; Kommentar" & vbCrLf & "[Erster]" & vbCrLf & "Wert=1" & vbCrLf & "Anderer = 2" & vbCrLf & vbCrLf & "[Zweiter]" & vbCrLf & "Wert=3" & vbCrLf)
         Assert.Equal("2", Datei.WertLesen("ERSTER", "anderer", "x", 1024))
