@@ -8,7 +8,7 @@ Public Class StartTests
     ''' </summary>
     <Fact>
     Public Sub Main_WritesDefaultsAndKeepsTheWindowOpen()
-        Dim Heim As String = Path.Combine(Ui.Einstellungen, "home")
+        Dim Heim As String = Directory.CreateDirectory(Path.Combine(Ui.Einstellungen, "home")).FullName
         Dim Start As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "JalroVo.exe") & """") With {.UseShellExecute = False}
         Start.EnvironmentVariables("HOME") = Heim
         Start.EnvironmentVariables("XDG_CONFIG_HOME") = Path.Combine(Heim, ".config")
