@@ -34,7 +34,9 @@ Public Class UpdateTests
                    FTPUserName = Encrypt("update")
                    FTPPasswort = Encrypt("geheim")
                    Dim Programm = Path.Combine(Application.StartupPath, "AutoUpdate.exe")
-                   For Each Fall In {("99.0.0", True), (Application.ProductVersion, False)}
+                   Dim Eigene = GetType(AutoUpdate).Assembly.GetName().Version
+                   Dim Neuere As New Version(Eigene.Major, Eigene.Minor, Eigene.Build + 1, Eigene.Revision)
+                   For Each Fall In {(Neuere.ToString(), True), (Eigene.ToString(), False)}
                        Dim Listener = Server(Fall.Item1)
                        Try
                            Ui.Meldungen.Clear()
