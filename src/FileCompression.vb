@@ -6,9 +6,9 @@ Public Class FileCompression
 
         ' --> GZip
 
-        Dim sourceStream As FileStream = New FileStream(destFile, FileMode.Create, FileAccess.Write, FileShare.Read)
-        Dim destStream As FileStream = New FileStream(sourceFile, FileMode.Open, FileAccess.Read, FileShare.Read)
-        Dim compressedStream As GZipStream = New GZipStream(sourceStream, CompressionMode.Compress)
+        Using sourceStream As FileStream = New FileStream(destFile, FileMode.Create, FileAccess.Write, FileShare.Read),
+              destStream As FileStream = New FileStream(sourceFile, FileMode.Open, FileAccess.Read, FileShare.Read),
+              compressedStream As GZipStream = New GZipStream(sourceStream, CompressionMode.Compress)
 
         Dim theByte As Integer
         Dim b(10000) As Byte
@@ -22,15 +22,16 @@ Public Class FileCompression
         compressedStream.Close()
         sourceStream.Close()
         destStream.Close()
+        End Using
     End Sub
 
     Public Shared Sub DecompressFile(ByVal sourceFile As String, ByVal destFile As String)
         Dim theByte As Integer
         Dim b(10000) As Byte
 
-        Dim sourceStream As FileStream = New FileStream(destFile, FileMode.Create, FileAccess.Write, FileShare.Read)
-        Dim destStream As FileStream = New FileStream(sourceFile, FileMode.Open, FileAccess.Read, FileShare.Read)
-        Dim compressedStream As GZipStream = New GZipStream(destStream, CompressionMode.Decompress)
+        Using sourceStream As FileStream = New FileStream(destFile, FileMode.Create, FileAccess.Write, FileShare.Read),
+              destStream As FileStream = New FileStream(sourceFile, FileMode.Open, FileAccess.Read, FileShare.Read),
+              compressedStream As GZipStream = New GZipStream(destStream, CompressionMode.Decompress)
 
         theByte = compressedStream.Read(b, 0, b.Length)
         While Not theByte = 0
@@ -41,6 +42,7 @@ Public Class FileCompression
         compressedStream.Close()
         sourceStream.Close()
         destStream.Close()
+        End Using
     End Sub
 
 End Class

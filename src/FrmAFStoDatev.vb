@@ -161,7 +161,7 @@ Public Class FrmAFStoDatev
             If FolderBrowserDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
                 TextBox6.Text = FolderBrowserDialog1.SelectedPath
                 If My.Computer.FileSystem.DirectoryExists(TextBox6.Text) Then
-                    If Mandant <> Mandant Then
+                    If Mandant <> TextBox6.Text Then
                         If File_Exist(AddBackslash(Mandant, "\") & "SYRINEX-to-DATEV.atd") Then
                             File_Delete(AddBackslash(Mandant, "\") & "SYRINEX-to-DATEV.atd")
                         End If
@@ -217,16 +217,15 @@ Public Class FrmAFStoDatev
 
             If My.Computer.FileSystem.DirectoryExists(TextBox6.Text) Then
 
-                ' If the folder file carries this program's version and its stored name equals the
-                ' selected entry, the source is blanked in the INI and the folder is not
-                ' rewritten.
+                ' If the folder file carries this program's version and its stored name is another
+                ' entry's, the source is blanked in the INI and the folder is not rewritten.
                 If GetFolderSettings("Settings", "Version", "", ExportSettingsPath) = PKtName Then
-                    testName = Val(GetFolderSettings("MandantSettings", "MandantName", "", ExportSettingsPath))
-                    If testName = ComboBox2.Text Then
+                    testName = GetFolderSettings("MandantSettings", "MandantName", "", ExportSettingsPath)
+                    If testName <> ComboBox2.Text Then
                         MandantenNeu = False
                         TextBox6.Text = ""
                         Write_INI("MandantSettings" & MyValue, "Source", TextBox6.Text, "")
-                        MessageBox.Show(Me, "Dieses Verzeichniss wird bereits für " & testName & " verwendet", PKtName, MessageBoxButtons.OK + MessageBoxIcon.Error)
+                        MessageBox.Show(Me, "Dieses Verzeichniss wird bereits für " & testName & " verwendet", PKtName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
                 End If
 
@@ -290,7 +289,7 @@ Public Class FrmAFStoDatev
             ' Shown even when BeQuiet is True, because only the error message honours it.
             MessageBox.Show(Me, "Einstellungen gespeichert", PKtName)
         Catch
-            If Not BeQuiet Then MessageBox.Show(Me, "Ungültige Angaben, Einstellungen nicht gespeichert", PKtName, MessageBoxButtons.OK + MessageBoxIcon.Error)
+            If Not BeQuiet Then MessageBox.Show(Me, "Ungültige Angaben, Einstellungen nicht gespeichert", PKtName, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 

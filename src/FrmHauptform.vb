@@ -210,7 +210,7 @@ Public Class FrmHauptform
 
     Public Sub CloseAllForms()
 
-        For Each frm As Form In Application.OpenForms
+        For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
             If frm.Name <> "FrmHauptform" Then
                 Try
                     frm?.Close()
@@ -234,9 +234,9 @@ Public Class FrmHauptform
 
 
     ''' <summary>
-    ''' True means the connection opened and closed. An exception from the statement itself is
-    ''' caught inside and still gives True. Update_SYRINEX_Datenbank logs the statement based on
-    ''' this result.
+    ''' True means the statement ran. An exception from the connection or the statement itself is
+    ''' caught inside and gives False. Update_SYRINEX_Datenbank logs the statement based on this
+    ''' result.
     ''' </summary>
     Private Function ExeCuteQuery(SQLStrg As String) As Boolean
         Dim rVal As Boolean = False
@@ -252,12 +252,12 @@ Public Class FrmHauptform
                     MyDBCom = New OdbcCommand(SQLStrg, MyDBCon)
                     MyDBReader = MyDBCom.ExecuteReader()
                     MyDBCom.Dispose()
+                    rVal = True
 
                 Catch ex As Exception
                 End Try
                 MyDBCon.Close()
                 MyDBCon.Dispose()
-                rVal = True
             Catch ex As Exception
 
             End Try
@@ -562,6 +562,11 @@ Public Class FrmHauptform
             ButtonTimerImport.Enabled = False
             Button2.Enabled = False
         End If
+        ' /timer starts the countdown of each side whose connection works.
+        If StartTimerOnStart Then
+            If ButtonTimerDatev.Enabled Then StartDatevTimer(True)
+            If ButtonTimerImport.Enabled Then StartImportTimer(True)
+        End If
 
         MinuteStrg = "00"
         SekundenStrg = "00"
@@ -589,7 +594,7 @@ Public Class FrmHauptform
         ListView2.Clear()
         Dim columns2 As ListView.ColumnHeaderCollection = ListView2.Columns
         columns2.Clear()
-        columns2.Add("Information").Width = ListView1.Width - LVScroll
+        columns2.Add("Information").Width = ListView2.Width - LVScroll
 
         If StartMinimized Then Me.WindowState = FormWindowState.Minimized
         Me.Show()
@@ -865,12 +870,12 @@ Public Class FrmHauptform
                                                 End If
                                             End If
                                         ' Move copies only when the archive has no file of that
-                                        ' name, and then deletes the source in either case.
+                                        ' name, and deletes the source once the archive holds it.
                                         Case MyWorkedFileStates.MoveAfterWork
                                             If Not System.IO.File.Exists(AddBackslash(AblagePfad, "\") & ExtractFileName(FileName)) Then
                                                 MYBOOLRESULT1 = MyFileCopy(FileName, AddBackslash(AblagePfad, "\") & ExtractFileName(FileName))
                                             End If
-                                            File_Delete(FileName)
+                                            If System.IO.File.Exists(AddBackslash(AblagePfad, "\") & ExtractFileName(FileName)) Then File_Delete(FileName)
                                         Case MyWorkedFileStates.NoFunktion
 
                                     End Select
@@ -1333,6 +1338,8 @@ Public Class FrmHauptform
         Dim MyRetVal As String = ""
         Dim myWhere As String = ""
         Dim ServerTyp As Integer = 0
+        ' Verarbeite_ListView holds Running for its whole list, so it is restored, not cleared.
+        Dim WarRunning As Boolean = Running
 
         Running = True
         If IsNumeric(Mandant) Then
@@ -1401,7 +1408,7 @@ Public Class FrmHauptform
         End If
 
 
-        Running = False
+        Running = WarRunning
         Return MyRetVal
     End Function
 

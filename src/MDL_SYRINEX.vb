@@ -21,7 +21,7 @@ Module MDL_SYRINEX
     End Function
 
     Public Function SYRINEX_Get_Artikel(ByVal ArtikelID As String) As Array
-        Dim Artikel(4) As Double
+        Dim Artikel(4) As String
 
         ' ODBC Verbindungsstring
         Dim MyConnection As OdbcConnection
@@ -29,7 +29,7 @@ Module MDL_SYRINEX
         Dim RunConnection As String = RunConnectionStrg
 
         ' IsNumeric restricts ArtikelID to a numeric string before it is placed in the IN list.
-        ' Otherwise all five slots stay 0.
+        ' Otherwise all five slots stay Nothing.
         If IsNumeric(ArtikelID) Then
             Try
                 MyConnection = New OdbcConnection(RunConnection)
@@ -47,8 +47,8 @@ Module MDL_SYRINEX
 
                     Dim myReader As OdbcDataReader = selectCommand.ExecuteReader
 
-                    ' When several rows match, the last one wins. A failed read or conversion
-                    ' leaves the slots set so far and zero for the rest.
+                    ' When several rows match, the last one wins. A failed read leaves the slots
+                    ' set so far and Nothing for the rest.
                     While myReader.Read()
                         Artikel(0) = Trim(myReader("Artikelnummer").ToString)
                         Artikel(1) = Trim(myReader("Bezeichnung").ToString)

@@ -34,7 +34,7 @@ Public Module MainModul
                 Dim CommandLine As String = commandLineArgs(iC).ToLower()
 
                 If InStr(CommandLine, "/timer") > 0 Then
-
+                    StartTimerOnStart = True
                 ElseIf InStr(CommandLine, "/adminmode") > 0 Then
                     AdminMode = True
 

@@ -147,8 +147,8 @@ Public Module MdlColor
             If Len(MyExcludeControls) > 0 Then
                 ' With a list given, a control is skipped when its name occurs anywhere inside
                 ' that string, so "Label12" in the list also skips "Label1". The list has no
-                ' separator rule of its own.
-                If InStr(MyExcludeControls, Ctl.Name) > 0 Then
+                ' separator rule of its own. A control without a name is never skipped.
+                If Ctl.Name <> "" AndAlso InStr(MyExcludeControls, Ctl.Name) > 0 Then
                     MyExcludeIt = True
                 Else
                     MyExcludeIt = False
@@ -210,6 +210,7 @@ Public Module MdlColor
                     .AutoSize = False
                     .ImageScalingSize = New Drawing.Size(20, 20)
                     .AutoSize = True
+                    .GripStyle = ToolStripGripStyle.Hidden
                 End With
 
             ElseIf Ctl.GetType Is GetType(System.Windows.Forms.MenuStrip) Then

@@ -11,7 +11,7 @@ Module MdlDragDrop
     Private WithEvents TmrLVScroll As New Timer
 
 #Region "API Declarations"
-    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, ByRef lParam As Object) As Integer
+    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal hwnd As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
 #End Region
 
     ''' <summary>
@@ -123,7 +123,7 @@ Module MdlDragDrop
             TmrLVScroll.Enabled = False
         End If
 
-        e.Effect = DragDropEffects.Move
+        If e.Data.GetDataPresent("System.Windows.Forms.ListView+SelectedListViewItemCollection") Then e.Effect = DragDropEffects.Move
         Pointt.X = e.X
         Pointt.Y = e.Y
         Pointt = lv.PointToClient(Pointt)
@@ -174,6 +174,9 @@ Module MdlDragDrop
                 End With
             End If
         End If
+        sb.Dispose()
+        p.Dispose()
+        g.Dispose()
 
         If Not IsNothing(LVhoverItem) Then
             ' Forces a repaint only when the hovered item changes, which erases the previous
@@ -189,16 +192,17 @@ Module MdlDragDrop
     ' -------------------------------------------------------------------------------------------
     Public Sub LV_ItemDrag(ByVal lv As ListViewExtended)
         ' Needs at least one selected item, or Item(0) throws. DoDragDrop returns only when the
-        ' drag has ended.
+        ' drag has ended, dropped or not, and the scroll timer stops with it.
         SelIndex = lv.SelectedIndices.Item(0)
         LVtmrParam = lv
         lv.DoDragDrop(lv.SelectedItems, DragDropEffects.Move)
+        TmrLVScroll.Enabled = False
     End Sub
     ' -------------------------------------------------------------------------------------------
     ' -------------------------------------------------------------------------------------------
     Private Sub ScrollControl(ByRef ctrl As Control, ByRef Direction As Integer)
         ' Direction is passed as wParam on every timer tick.
-        SendMessage(ctrl.Handle.ToInt32, 277, Direction, vbNull)
+        SendMessage(ctrl.Handle.ToInt32, 277, Direction, 0)
     End Sub
     ' -------------------------------------------------------------------------------------------
     ' -------------------------------------------------------------------------------------------

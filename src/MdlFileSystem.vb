@@ -161,9 +161,9 @@ Module MdlFileSystem
     Public Function Get_File_DateTime(File As String) As String
         Dim FileInfo As String = ""
 
-        ' An empty name returns "". Only the date part is kept, and the time of day is dropped.
+        ' An empty name returns "". The date and the time of day are kept.
         If Len(File) > 0 Then
-            FileInfo = System.IO.File.GetLastWriteTime(File).ToShortDateString
+            FileInfo = System.IO.File.GetLastWriteTime(File).ToString
         End If
 
         Return FileInfo
@@ -177,9 +177,8 @@ Module MdlFileSystem
         Dim Z_ As String = Get_File_DateTime(Ziel)
 
         If IsDate(Q_) And IsDate(Z_) Then
-            ' Because only dates survive, the result is always a whole number of days in minutes:
-            ' files written on consecutive days give 1440, and files written on the same day give
-            ' 0. The absolute value makes the argument order irrelevant.
+            ' Files written at 10:00 and 10:30 give 30. The absolute value makes the argument order
+            ' irrelevant.
             Erg = Math.Abs(DateDiff(DateInterval.Minute, CDate(Q_), CDate(Z_)))
         End If
         Return Erg

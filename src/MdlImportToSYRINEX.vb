@@ -57,8 +57,8 @@ Module MdlImportToSYRINEX
     End Function
 
     ''' <summary>
-    ''' Returns the new item key, or 0 when a value is not numeric or the insert fails, since errors
-    ''' are swallowed here.
+    ''' Returns the new item key, or 0 when a value is not numeric. A failing insert throws to the
+    ''' caller, which reports it.
     ''' </summary>
     Private Function Insert_Positionen_Auftrag(AuftragsID As String, AdressID As String, Pos As String, ArtikelID As String, ArtikelArt As String, Bezeichnung As String, Menge As String, Preis As String) As Long
         Dim Pk As Long = 0, SqlString As String, SqlStrg As String, sp As String
@@ -67,7 +67,7 @@ Module MdlImportToSYRINEX
             sp = "[Auftrag],[Adresse],[Artikel],[Art],[Pos],[PBezeichnung],[Anzahl],[Preis]"
 
             Try
-                Dim SYRINEXConnection As New Odbc.OdbcConnection(RunConnectionStrg)
+                Using SYRINEXConnection As New Odbc.OdbcConnection(RunConnectionStrg)
                 SYRINEXConnection.Open()
 
                 SqlString = ConvertSQLString("INSERT INTO [Positionen] (" & sp & ") VALUES (" & CreateInsertSQLStrg(sp) & ")")
@@ -90,8 +90,9 @@ Module MdlImportToSYRINEX
                     SYRINEXCommand.CommandText = SqlStrg
                     Pk = SYRINEXCommand.ExecuteScalar()
                 End Using
+                End Using
             Catch ex As Exception
-
+                Throw
             End Try
         End If
 
@@ -107,7 +108,7 @@ Module MdlImportToSYRINEX
             sp = "[Mandant],[Art],[Adresse1]"
 
             Try
-                Dim SYRINEXConnection As New Odbc.OdbcConnection(RunConnectionStrg)
+                Using SYRINEXConnection As New Odbc.OdbcConnection(RunConnectionStrg)
                 SYRINEXConnection.Open()
 
                 SqlString = ConvertSQLString("INSERT INTO [Auftrag] (" & sp & ") VALUES (" & CreateInsertSQLStrg(sp) & ")")
@@ -120,6 +121,7 @@ Module MdlImportToSYRINEX
                     SYRINEXCommand.ExecuteNonQuery()
                     SYRINEXCommand.CommandText = SqlStrg
                     Pk = SYRINEXCommand.ExecuteScalar()
+                End Using
                 End Using
             Catch ex As Exception
 
@@ -164,8 +166,8 @@ Module MdlImportToSYRINEX
                                         ' The row that created the header also becomes the first
                                         ' item line.
                                         Insert_Positionen_Auftrag(Pk, AZ(ImportReader.Item(If(AuftragsFilter, "")), "N", ""), Pos, AZ(ImportReader.Item(If(ArtikelFilter, "")), "N", ""), AZ(ImportReader.Item(If(ArtikelID, "")), "N", ""), AZ(ImportReader.Item(If(ArtikelFilter1, "")), "N", ""), AZ(ImportReader.Item(If(ArtikelFilter2, "")), "N", ""), AZ(ImportReader.Item(If(ArtikelFilter3, "")), "N", ""))
-                                        ' Insert_Positionen_Auftrag swallows its own errors, so
-                                        ' Pos advances even when an item line was not written.
+                                        ' A failing insert is reported below and Pos stays; a
+                                        ' row that is not numeric still advances Pos.
                                         Pos = Pos + 1
                                     Catch ex As Exception
                                         MessageBox.Show(ex.Message, PKtName)
@@ -208,7 +210,8 @@ Module MdlImportToSYRINEX
         If Not IsNumeric(ID) Then Return UpdateOK
 
         Try
-            Dim ImportConnection As Odbc.OdbcConnection = New Odbc.OdbcConnection(RunImportConnectionStrg), SqlString As String
+            Dim SqlString As String
+            Using ImportConnection As Odbc.OdbcConnection = New Odbc.OdbcConnection(RunImportConnectionStrg)
             ImportConnection.Open()
 
             SqlString = ConvertSQLString("UPDATE [" & Tabelle & "] SET [" & Feld & "]=? WHERE ([" & IDFeld & "] IN (" & ID & "))")
@@ -221,6 +224,7 @@ Module MdlImportToSYRINEX
                 End If
 
                 ImportCommand.ExecuteNonQuery()
+            End Using
             End Using
             ' Becomes True even if no row matched, because only an exception counts as failure.
             UpdateOK = True
@@ -288,7 +292,7 @@ Module MdlImportToSYRINEX
                                 ImportReader.Close()
                                 ImportCommand.Dispose()
                             Catch ex As Exception
-
+                                MessageBox.Show(ex.Message, PKtName)
                             End Try
 
                             ImportConnection.Close()
@@ -297,7 +301,7 @@ Module MdlImportToSYRINEX
                     End If
 
                 Catch ex As Exception
-
+                    MessageBox.Show(ex.Message, PKtName)
                 End Try
             End If
 

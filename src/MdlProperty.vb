@@ -86,11 +86,10 @@ Module MdlProperty
         Dim BFlags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public
         Dim Result As Boolean
 
-        ' The lookup runs on the Control base type, not on theCtrl's type, so the result depends
-        ' only on thePropName. A property declared only by a derived type, such as ReadOnly on
-        ' TextBoxBase, counts as missing. The match ignores case, but the GetProperty calls in the
-        ' setters do not, so names must use exact casing.
-        Result = GetType(System.Windows.Forms.Control).FindMembers(MemberTypes.Property, BFlags, Function(member As MemberInfo, criteria As Object) member.Name.Equals(thePropName, StringComparison.InvariantCultureIgnoreCase), Nothing).Length > 0
+        ' The lookup runs on theCtrl's own type, so a property declared only by a derived type,
+        ' such as ReadOnly on TextBoxBase, counts. The match uses exact casing, as the GetProperty
+        ' calls in the setters do.
+        Result = theCtrl.GetType().FindMembers(MemberTypes.Property, BFlags, Function(member As MemberInfo, criteria As Object) member.Name.Equals(thePropName), Nothing).Length > 0
 
         Return Result
     End Function

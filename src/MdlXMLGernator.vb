@@ -303,7 +303,7 @@ Module MdlXMLGernator
                         End If
 
                         Try
-                            Dim xmSettings As New System.Xml.XmlTextWriter(FileName, System.Text.Encoding.UTF8)
+                            Using xmSettings As New System.Xml.XmlTextWriter(FileName, System.Text.Encoding.UTF8)
                             xmSettings.WriteStartDocument(True)
                             xmSettings.Formatting = Xml.Formatting.Indented
                             xmSettings.Indentation = 2
@@ -396,7 +396,7 @@ Module MdlXMLGernator
                                 ' A second connection is needed because DR_RUN keeps its reader
                                 ' open on Connection_RUN for the whole time this invoice is
                                 ' written.
-                                Dim Connection_Positionen As New Data.Odbc.OdbcConnection(myRunConnectionStrg)
+                                Using Connection_Positionen As New Data.Odbc.OdbcConnection(myRunConnectionStrg)
                                 Connection_Positionen.Open()
                                 Try
                                     Dim Command_Positionen As New Data.Odbc.OdbcCommand(MySQL_Positionen, Connection_Positionen)
@@ -411,9 +411,9 @@ Module MdlXMLGernator
                                             ' arrTax and the three total arrays, so the field must
                                             ' be 1, 2 or 3; for example "2" gives index 1. A value
                                             ' that does not parse, or falls outside 1 to 3, throws
-                                            ' here and ends the position loop through the catch
-                                            ' below. The file is still finished, containing only
-                                            ' the items written up to that point. This lookup runs
+                                            ' here or below, and the catches below pass it on, so
+                                            ' the file is not finished and the function returns
+                                            ' False. This lookup runs
                                             ' before the Art check, so the rule applies even to
                                             ' rows that Art 7 or 13 would skip.
                                             PositionsArtikelMwstNummer = CInt(CDbl(arrSYRINEXArtikelVonPositionen(0)) - 1)
@@ -704,15 +704,18 @@ Module MdlXMLGernator
                                         End If
                                     Loop
                                     ' Reader and command are released before the connection is
-                                    ' closed. If an exception occurs, they are left to the
-                                    ' connection close below.
+                                    ' closed. If an exception occurs, they are left to the end of
+                                    ' the Using below.
                                     DR_Positionen.Close()
                                     Command_Positionen.Dispose()
                                 Catch ex As Exception
+                                    Throw
                                 End Try
                                 Connection_Positionen.Close()
                                 Connection_Positionen.Dispose()
+                                End Using
                             Catch ex As Exception
+                                Throw
                             End Try
                             ' Fees take their rate index from the caller, not from an article:
                             ' Versand_MWST 1 maps to index 0. If the value is outside 1 to 3, any
@@ -876,6 +879,7 @@ Module MdlXMLGernator
                             xmSettings.Flush()
                             xmSettings.Close()
                             Create_Invoice_XML = True
+                            End Using
                         Catch ex As Exception
                         End Try
                     Loop

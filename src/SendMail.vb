@@ -204,9 +204,11 @@ Public Module SendMail
     End Function
 
     Public Sub WriteAndOpenInNotepad(pContent As String)
-        ' GetTempFileName creates a file with a unique name, and the text is written to that name
-        ' with ".txt" appended.
-        Dim fileName As String = System.IO.Path.GetTempFileName() & ".txt"
+        ' GetTempFileName creates a file with a unique name. It is renamed with ".txt" appended,
+        ' and the text is written there.
+        Dim fileName As String = System.IO.Path.GetTempFileName()
+        System.IO.File.Move(fileName, fileName & ".txt")
+        fileName = fileName & ".txt"
         System.IO.File.WriteAllText(fileName, pContent)
         Process.Start("notepad.exe", fileName)
     End Sub

@@ -199,8 +199,8 @@ Public Class FrmSYRINEXImport
         Dim connstring As String = Get_MSSQLConnectionStrg(TextBoxServer.Text, TextBoxDatabase.Text, TextBoxPort.Text, TextBoxUserName.Text, TextBoxPasswort.Text, UseWindowsAuth)
         Dim sSQL = ""
 
-        ' With an empty connection string the lists are left unchanged. Errors below are not
-        ' reported, and the lists stay empty or partly filled.
+        ' With an empty connection string the lists are left unchanged. Errors below are shown,
+        ' and the lists stay empty or partly filled.
         If connstring <> "" Then
 
             Clear_Import_Fields()
@@ -247,14 +247,14 @@ Public Class FrmSYRINEXImport
                     VCMD.Dispose()
 
                 Catch ex As Exception
-
+                    MessageBox.Show(ex.Message, PKtName)
                 End Try
 
                 VConnODBC.Close()
                 VConnODBC.Dispose()
 
             Catch ex As Exception
-
+                MessageBox.Show(ex.Message, PKtName)
             End Try
 
         End If
@@ -386,7 +386,7 @@ Public Class FrmSYRINEXImport
                 VConnODBC.Close()
 
             Catch ex As Exception
-
+                VConnODBC.Close()
             End Try
 
         Catch ex As Exception

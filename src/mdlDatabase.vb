@@ -37,10 +37,11 @@ Module mdlDatabase
                     ' only the order counts.
                     mySQL = "SELECT * FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME = ?"
                 Else
-                    ' LIKE '%' matches every column name, so this returns the same rows as the
-                    ' query above.
+                    ' LIKE '%' matches every column name. MySQL lists the columns of every
+                    ' database, so the schema is limited to the connection's own, as SQL Server's
+                    ' INFORMATION_SCHEMA is.
                     mySQL = "SELECT * FROM INFORMATION_SCHEMA.COLUMNS WHERE column_name LIKE '%' " &
-                            " AND TABLE_NAME = ?"
+                            " AND TABLE_SCHEMA = DATABASE() AND TABLE_NAME = ?"
                 End If
 
                 Dim Name As String
@@ -86,7 +87,7 @@ Module mdlDatabase
                                 End If
                             Else
                                 If ord1(7) = "date" Then
-                                    Retval = Retval & ", Format(`" & Name & "`,'dd-MM-yyyy') as " & AS_SIGN
+                                    Retval = Retval & ", DATE_FORMAT(`" & Name & "`,'%d-%m-%Y') as " & AS_SIGN
                                 Else
                                     'MySQL
                                     Retval = Retval & ", `" & Name & "`"
@@ -134,7 +135,7 @@ Module mdlDatabase
                     mySQL = "SELECT * FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME = ?"
                 Else
                     mySQL = "SELECT * FROM INFORMATION_SCHEMA.COLUMNS WHERE column_name LIKE '%' " &
-                            " AND TABLE_NAME = ?"
+                            " AND TABLE_SCHEMA = DATABASE() AND TABLE_NAME = ?"
                 End If
 
                 Dim Name As String
@@ -172,7 +173,7 @@ Module mdlDatabase
                             Else
 
                                 If ord1(7) = "date" Then
-                                    Retval = Retval & ", Format(`" & Name & "`,'dd-MM-yyyy') as " & AS_SIGN
+                                    Retval = Retval & ", DATE_FORMAT(`" & Name & "`,'%d-%m-%Y') as " & AS_SIGN
                                 Else
                                     'MySQL
                                     Retval = Retval & ", `" & Name & "`"

@@ -42,6 +42,14 @@ Public Class DatevTests
                        Assert.Equal(1, CInt(Ui.Wert("SELECT Fibu_Forderung FROM Auftrag WHERE Auftrag = " & Nummer)))
                        Assert.Contains("`Fibu_Forderung` = 1 WHERE (`Auftrag` In (" & Nummer & "))", File.ReadAllText(UpdateLogFileName))
                    Next
+                   ' Without its archive folder, a move keeps the source.
+                   Syrinex.Leeren()
+                   Syrinex.Auftrag("R2001")
+                   Dim Ohne = Syrinex.Mandant(MyWorkedFileStates.MoveAfterWork)
+                   Directory.Delete(Path.Combine(Ohne, "Ablage"))
+                   Syrinex.Pdf(Ohne, "Rechnung_R2001.pdf")
+                   Assert.EndsWith("DATEI verarbeitet", Syrinex.DatevLauf().Single())
+                   Assert.True(File.Exists(Path.Combine(Ohne, "Quelle", "Rechnung_R2001.pdf")))
                End Sub)
     End Sub
 
@@ -71,6 +79,16 @@ Public Class DatevTests
                    Assert.Single(Zeilen)
                    Assert.EndsWith("R4999.pdf -- ERROR: Kein passender Datensatz zur Datei gefunden", Zeilen(0))
                    Assert.True(File.Exists(Path.Combine(Ordner, "Ziel", "R4000.zip")))
+                   ' One file of the list leaves the list's Running flag set.
+                   Dim Haupt = Syrinex.Hauptform()
+                   Running = True
+                   Try
+                       Dim Einzeln = Haupt.GetType().GetMethod("Verarbeite_SYRINEX_EinzelDatei", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                       Assert.Equal("ERROR: Kein passender Datensatz zur Datei gefunden", Einzeln.Invoke(Haupt, {"0", Path.Combine(Ordner, "Quelle", "R4999.pdf")}))
+                       Assert.True(Running)
+                   Finally
+                       Running = False
+                   End Try
                End Sub)
     End Sub
 

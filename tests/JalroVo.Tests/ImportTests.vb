@@ -3,7 +3,7 @@ Public Class ImportTests
 
     ''' <summary>An import table with two rows for key 7, one for key 8 and one filtered out.</summary>
     Friend Shared Sub ImportTabelle()
-        Ui.Sql("CREATE TABLE IF NOT EXISTS importauftrag (ID INT AUTO_INCREMENT PRIMARY KEY, Schluessel INT, Art INT, Adresse INT, Artikel INT, ArtikelArt INT, Bezeichnung VARCHAR(100), Menge DECIMAL(10,2), Preis DECIMAL(10,2), Offen BIT, Erledigt BIT)", ImportOdbc)
+        Ui.Sql("CREATE TABLE IF NOT EXISTS importauftrag (ID INT AUTO_INCREMENT PRIMARY KEY, Schluessel INT, Art INT, Adresse INT, Artikel INT, ArtikelArt INT, Bezeichnung VARCHAR(300), Menge DECIMAL(10,2), Preis DECIMAL(10,2), Offen BIT, Erledigt BIT)", ImportOdbc)
         Ui.Sql("DELETE FROM importauftrag", ImportOdbc)
         Ui.Sql("INSERT INTO importauftrag (Schluessel, Art, Adresse, Artikel, ArtikelArt, Bezeichnung, Menge, Preis, Offen, Erledigt) VALUES " &
                "(7, 4, 1, 1, 0, 'Schraube', 2, 12.5, 1, 0), (7, 4, 1, 2, 0, 'Buch', 1, 10, 1, 0), (8, 4, 1, 1, 0, 'Schraube', 3, 1, 1, 0), (9, 4, 1, 1, 0, 'alt', 1, 1, 0, 0)", ImportOdbc)
@@ -31,8 +31,11 @@ Public Class ImportTests
                    ImportTabelle()
                    Dim Haupt = Syrinex.Hauptform()
                    Haupt.ListView2.Items.Clear()
+                   Dim Verbindungen = Function() CLng(Ui.Wert("SELECT COUNT(*) FROM information_schema.PROCESSLIST WHERE USER = 'syrinex'"))
+                   Dim Vorher = Verbindungen()
                    Haupt.Button2.PerformClick()
                    Assert.Empty(Ui.Meldungen)
+                   Assert.Equal(Vorher, Verbindungen())
 
                    Dim Auftraege = Haupt.ListView2.Items.Cast(Of ListViewItem).Select(Function(i) CInt(i.Tag)).ToList()
                    Assert.Equal(Auftraege.Select(Function(n) "ID: " & n & " erstellt"), Haupt.ListView2.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
@@ -63,6 +66,17 @@ Public Class ImportTests
                    Dim Nummer = CInt(Haupt.ListView2.Items.Cast(Of ListViewItem).Single().Tag)
                    Assert.Equal(1L, CLng(Ui.Wert("SELECT COUNT(*) FROM Positionen WHERE Auftrag = " & Nummer)))
                    Assert.Equal(1L, CLng(Ui.Wert("SELECT COUNT(*) FROM importauftrag WHERE Offen = 1 AND Schluessel IS NULL", ImportOdbc)))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AFailingItemInsert_IsReported()
+        Ui.Run(Sub()
+                   Syrinex.Leeren()
+                   ImportTabelle()
+                   Ui.Sql("UPDATE importauftrag SET Bezeichnung = REPEAT('x', 300) WHERE Bezeichnung = 'Buch'", ImportOdbc)
+                   Syrinex.Hauptform().Button2.PerformClick()
+                   Assert.Contains(Ui.Meldungen, Function(m) m.Contains("PBezeichnung"))
                End Sub)
     End Sub
 

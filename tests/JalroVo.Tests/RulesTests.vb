@@ -67,6 +67,46 @@ Public Class RulesTests
                End Sub)
     End Sub
 
+    ''' <summary>Date columns are formatted wherever they stand; another database's table is left out.</summary>
+    <Fact>
+    Public Sub AllFields_FormatEveryDateColumn_OfTheOwnDatabase()
+        Ui.Run(Sub()
+                   Syrinex.Leeren()
+                   Syrinex.Hauptform()
+                   Ui.Sql("CREATE TABLE IF NOT EXISTS termine (Tag DATE, Nummer INT, Bis DATE)")
+                   Ui.Sql("CREATE TABLE IF NOT EXISTS termine (Fremd INT)", Replace(Ui.SyrinexOdbc, "Database=syrinex;", "Database=syrinex_import;"))
+                   Dim Felder = Get_All_Fields("termine")
+                   Assert.Equal("DATE_FORMAT(`Tag`,'%d-%m-%Y') as Tag, `Nummer`, DATE_FORMAT(`Bis`,'%d-%m-%Y') as Bis", Felder)
+                   Ui.Sql("SELECT " & Felder & " FROM termine")
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FileTimes_DifferInMinutes()
+        Ui.Run(Sub()
+                   Dim Erste = Path.Combine(Ui.Einstellungen, "erste.txt"), Zweite = Path.Combine(Ui.Einstellungen, "zweite.txt")
+                   File.WriteAllText(Erste, "")
+                   File.WriteAllText(Zweite, "")
+                   File.SetLastWriteTime(Erste, New Date(2024, 3, 15, 10, 0, 0))
+                   File.SetLastWriteTime(Zweite, New Date(2024, 3, 15, 10, 30, 0))
+                   Assert.Equal(30L, ZeitDiffDateien(Zweite, Erste))
+               End Sub)
+    End Sub
+
+    ''' <summary>A property of the control's own type is set; a name in other casing is passed over.</summary>
+    <Fact>
+    Public Sub ControlProperties_OfTheControlsOwnType()
+        Ui.Run(Sub()
+                   Using Fenster As New Form, Feld As New TextBox
+                       Fenster.Controls.Add(Feld)
+                       SetControlsPropVal(Fenster, New TextBox, "ReadOnly", True)
+                       Assert.True(Feld.ReadOnly)
+                       SetAllControlsPropVal(Fenster, "readonly", False)
+                       Assert.True(Feld.ReadOnly)
+                   End Using
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub ImportSelect_WithNoneOneOrTwoFilters()
         Ui.Run(Sub()

@@ -31,10 +31,15 @@ Public Class SettingsTests
                End Sub)
     End Sub
 
+    ''' <summary>
+    ''' A second save keeps the Mandant's own folder; another Mandant is refused that folder, and a
+    ''' save with no Mandant selected says so.
+    ''' </summary>
     <Fact>
     Public Sub AFStoDatev_SavesTheMandant_AndListsEveryFault()
         Ui.Run(Sub()
                    Syrinex.Leeren()
+                   Ui.Sql("INSERT INTO Mandant (Mandant, Firma1) VALUES (2, 'Zweite GmbH')")
                    Dim Ordner = Syrinex.Mandant()
                    Write_INI("MandantSettings0", "Target", "", "")
                    Dim Haupt = Syrinex.Hauptform()
@@ -52,6 +57,26 @@ Public Class SettingsTests
                    Dim Atd = Path.Combine(Ordner, "Quelle", PKtName & ".atd")
                    Assert.Equal("Muster GmbH", Get_InI("MandantSettings", "MandantName", "", Atd))
                    Assert.Equal(Syrinex.Vorlage, Get_InI("MANDANT", "EMAILFILENAME", "", Atd))
+
+                   Form.TextBox7.Text = Path.Combine(Ordner, "Ziel")
+                   Form.TextBox9.Text = "12345"
+                   Ui.Meldungen.Clear()
+                   Form.Button7.PerformClick()
+                   Assert.Equal({"Sollen die Einstellungen für Muster GmbH  gespeichert werden?", "Einstellungen gespeichert"}, Ui.Meldungen)
+                   Assert.Equal(Path.Combine(Ordner, "Quelle"), Get_InI("MandantSettings0", "Source", "", ""))
+
+                   Form.ComboBox2.SelectedIndex = 1
+                   Form.TextBox6.Text = Path.Combine(Ordner, "Quelle")
+                   Ui.Meldungen.Clear()
+                   Form.Button7.PerformClick()
+                   Assert.Equal("Dieses Verzeichniss wird bereits für Muster GmbH verwendet", Ui.Meldungen(1))
+                   Assert.Equal("", Get_InI("MandantSettings1", "Source", "", ""))
+                   Assert.Equal("Muster GmbH", Get_InI("MandantSettings", "MandantName", "", Atd))
+
+                   Form.ComboBox2.SelectedIndex = -1
+                   Ui.Meldungen.Clear()
+                   Form.Button7.PerformClick()
+                   Assert.Equal("Ungültige Angaben, Einstellungen nicht gespeichert", Ui.Meldungen(1))
                End Sub)
     End Sub
 
@@ -132,11 +157,18 @@ Public Class SettingsTests
                End Sub)
     End Sub
 
-    ''' <summary>Closing asks first; the window's place is stored for the next start.</summary>
+    ''' <summary>
+    ''' Closing asks first; the window's place is stored for the next start. CloseAllForms closes
+    ''' every other window.
+    ''' </summary>
     <Fact>
     Public Sub Closing_AsksAndStoresThePosition()
         Ui.Run(Sub()
                    Dim Haupt = Syrinex.Hauptform()
+                   Dim Fenster As New Form
+                   Fenster.Show()
+                   Haupt.CloseAllForms()
+                   Assert.True(Fenster.IsDisposed)
                    Ui.Antwort = DialogResult.No
                    Haupt.Close()
                    Assert.Equal({"Programm beenden?"}, Ui.Meldungen)

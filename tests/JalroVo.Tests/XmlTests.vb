@@ -44,11 +44,16 @@ Public Class XmlTests
                    Assert.Equal("115.00", Summe.Attribute("net_total_amount").Value)
                    Dim Steuern = Summe.Elements().Select(Function(e) e.Attribute("tax").Value & ":" & e.Attribute("tax_amount").Value).ToList()
                    Assert.Equal({"7.00:0.70", "19.00:19.95"}, Steuern)
+
+                   ' An article without a tax key fails the invoice instead of cutting it short.
+                   Ui.Sql("INSERT INTO Artikel VALUES (3, '1003', 'Frei', NULL, 1, 1)")
+                   Ui.Sql("INSERT INTO Positionen (Auftrag, Artikel, Art, Pos, PBezeichnung, Anzahl, Preis) VALUES (" & Nummer & ", 3, 0, 3, 'Frei', 1, 1)")
+                   Assert.False(MdlXMLGernator.Create_Invoice_XML(Datei, CStr(Nummer), 1))
                End Sub)
     End Sub
 
     <Fact>
-    Public Sub MwSt_RateByDate()
+    Public Sub MwSt_RateByDate_AndTheArticle()
         Ui.Run(Sub()
                    Syrinex.Leeren()
                    Syrinex.Hauptform()
@@ -56,6 +61,7 @@ Public Class XmlTests
                    Assert.Equal(New Double() {16, 5, 0}, SYRINEX_Get_MwSt("01.07.2020"))
                    Assert.Equal(New Double() {19, 7, 0}, SYRINEX_Get_MwSt("01.01.2021"))
                    Assert.Equal(New Double() {19, 7, 0}, SYRINEX_Get_MwSt("kein Datum"))
+                   Assert.Equal({"1001", "Schraube", "1", "1", "1"}, CType(SYRINEX_Get_Artikel("1"), String()))
                End Sub)
     End Sub
 
