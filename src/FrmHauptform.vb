@@ -59,7 +59,7 @@ Public Class FrmHauptform
             DisableButton()
 
             currentBtn = CType(senderBtn, IconButton)
-            currentBtn.BackColor = System.Drawing.Color.FromArgb(11, 7, 17)
+            currentBtn.BackColor = MyRGBColors.DarkBlue
             currentBtn.ForeColor = customColor
             currentBtn.IconColor = customColor
             currentBtn.TextAlign = ContentAlignment.MiddleCenter
@@ -223,7 +223,7 @@ Public Class FrmHauptform
 
     Private Sub DisableButton()
         If (currentBtn IsNot Nothing) Then
-            currentBtn.BackColor = System.Drawing.Color.FromArgb(11, 7, 17)
+            currentBtn.BackColor = MyRGBColors.DarkBlue
             currentBtn.ForeColor = System.Drawing.Color.Gainsboro
             currentBtn.IconColor = System.Drawing.Color.Gainsboro
             currentBtn.TextAlign = ContentAlignment.MiddleLeft
@@ -244,9 +244,8 @@ Public Class FrmHauptform
             Dim MyDBCon As OdbcConnection
             Dim MyDBCom As OdbcCommand
             Dim MyDBReader As OdbcDataReader
-            Dim AFSDBConnection As String = MdlMain.RunConnectionStrg
             Try
-                MyDBCon = New OdbcConnection(AFSDBConnection)
+                MyDBCon = New OdbcConnection(RunConnectionStrg)
                 MyDBCon.Open()
                 Try
                     MyDBCom = New OdbcCommand(SQLStrg, MyDBCon)
@@ -261,11 +260,8 @@ Public Class FrmHauptform
             Catch ex As Exception
 
             End Try
-            SQLStrg = SQLStrg
 
         Catch ex As Exception
-            Dim tb = InStr(SQLStrg, "ALTER TABLE")
-            Dim tc = InStr(SQLStrg, "Delete")
         End Try
         Return rVal
     End Function
@@ -730,19 +726,18 @@ Public Class FrmHauptform
     Public Function Run_SYRINEX_Datensatz(Mandant As Integer, AuftragsID As String, FileName As String, Versand_MWST As Integer, TargetPath As String, UpdateAuftrag As Boolean) As String
         Dim TempPath As String
         Dim MyRetVal As String = ""
-        Dim OutlookMessage As String
+        Dim ErstellDatum As String
         Dim TempPDFFileName As String
         Dim TarGetFileName As String
         Dim TempXMLDateiName As String
         Dim TempDocumentXMLDatei As String
         Dim TempOriginalPDFFileName As String
-        Dim AFSDBConnection As String = RunConnectionStrg
         Dim SQLFilter As String = ""
         Dim ServerTyp As Integer = 0
         Dim ZipResult As Boolean
-        Dim MYBOOLRESULT3 As Boolean
-        Dim MYBOOLRESULT2 As Boolean
-        Dim MYBOOLRESULT1 As Boolean
+        Dim DokumentXmlErstellt As Boolean
+        Dim DatenXmlErstellt As Boolean
+        Dim PdfKopiert As Boolean
 
 
         TempPath = System.IO.Path.GetTempPath
@@ -764,7 +759,7 @@ Public Class FrmHauptform
                 Dim MyDBCon As OdbcConnection
                 Dim MyDBCom As OdbcCommand
                 Dim MyDBReader As OdbcDataReader
-                MyDBCon = New OdbcConnection(AFSDBConnection)
+                MyDBCon = New OdbcConnection(RunConnectionStrg)
                 MyDBCon.Open()
                 Try
 
@@ -798,15 +793,15 @@ Public Class FrmHauptform
                             ' Buchdatum, else the PDF's file timestamp. It is reduced to year and
                             ' month below.
                             If IsDate(MyDBReader("Vorgangsdatum")) Then
-                                OutlookMessage = MyDBReader("Vorgangsdatum")
+                                ErstellDatum = MyDBReader("Vorgangsdatum")
                             Else
                                 If IsDate(MyDBReader("Buchdatum")) Then
-                                    OutlookMessage = MyDBReader("Buchdatum")
+                                    ErstellDatum = MyDBReader("Buchdatum")
                                 Else
-                                    OutlookMessage = FileDateTime(FileName)
+                                    ErstellDatum = FileDateTime(FileName)
                                 End If
                             End If
-                            OutlookMessage = FormatiereDatum(OutlookMessage, "yyyy-MM")
+                            ErstellDatum = FormatiereDatum(ErstellDatum, "yyyy-MM")
 
                             ' In demo mode every temp file carries the "Demo_" prefix. The ZIP
                             ' entries take the temp file names, so the prefix ends up inside the
@@ -818,18 +813,18 @@ Public Class FrmHauptform
                             ' Datev-Variante "0" selects the receivable-ledger XML pair; any other
                             ' INI value selects the invoice pair.
                             If MyBelegArt = 0 Then
-                                MYBOOLRESULT2 = MdlXMLGernator.Create_ReceivableLedger_XML(TempXMLDateiName, MyDBReader("Auftrag").ToString, Versand_MWST)
-                                MYBOOLRESULT3 = MdlXMLGernator.Create_ReceivableLedger_Document_XML(OutlookMessage, TempDocumentXMLDatei, NowFileName, NowFileExstension, Mandant)
+                                DatenXmlErstellt = MdlXMLGernator.Create_ReceivableLedger_XML(TempXMLDateiName, MyDBReader("Auftrag").ToString, Versand_MWST)
+                                DokumentXmlErstellt = MdlXMLGernator.Create_ReceivableLedger_Document_XML(ErstellDatum, TempDocumentXMLDatei, NowFileName, NowFileExstension, Mandant)
                             Else
-                                MYBOOLRESULT2 = MdlXMLGernator.Create_Invoice_XML(TempXMLDateiName, MyDBReader("Auftrag").ToString, Versand_MWST)
-                                MYBOOLRESULT3 = MdlXMLGernator.Create_Invoice_Dokument_XML(OutlookMessage, TempDocumentXMLDatei, NowFileName, NowFileExstension, Mandant)
+                                DatenXmlErstellt = MdlXMLGernator.Create_Invoice_XML(TempXMLDateiName, MyDBReader("Auftrag").ToString, Versand_MWST)
+                                DokumentXmlErstellt = MdlXMLGernator.Create_Invoice_Dokument_XML(ErstellDatum, TempDocumentXMLDatei, NowFileName, NowFileExstension, Mandant)
 
                             End If
-                            MYBOOLRESULT1 = MyFileCopy(FileName, TempPDFFileName)
+                            PdfKopiert = MyFileCopy(FileName, TempPDFFileName)
 
                             ' The ZIP is only built when both XML files and the PDF copy
                             ' succeeded.
-                            If MYBOOLRESULT2 And MYBOOLRESULT3 And MYBOOLRESULT1 Then
+                            If DatenXmlErstellt And DokumentXmlErstellt And PdfKopiert Then
                                 Try
 
                                     Using DatevZip As New ZipFile()
@@ -857,23 +852,23 @@ Public Class FrmHauptform
                                     ' Ablage decides what happens to the source PDF once the ZIP
                                     ' exists. AblageOrdner is the archive folder used for copy and
                                     ' move.
-                                    Dim ok As Integer = CInt(Get_InI("MandantSettings" & Mandant, "Ablage", "0", ""))
+                                    Dim Ablage As Integer = CInt(Get_InI("MandantSettings" & Mandant, "Ablage", "0", ""))
                                     Dim AblagePfad As String = Get_InI("MandantSettings" & Mandant, "AblageOrdner", "", "")
-                                    Select Case ok
+                                    Select Case Ablage
 
                                         Case MyWorkedFileStates.DeleteAfterWork
                                             File_Delete(FileName)
                                         Case MyWorkedFileStates.CopyAfterWork
                                             If My.Computer.FileSystem.DirectoryExists(AblagePfad) Then
                                                 If Not System.IO.File.Exists(AddBackslash(AblagePfad, "\") & ExtractFileName(FileName)) Then
-                                                    MYBOOLRESULT1 = MyFileCopy(FileName, AddBackslash(AblagePfad, "\") & ExtractFileName(FileName))
+                                                    PdfKopiert = MyFileCopy(FileName, AddBackslash(AblagePfad, "\") & ExtractFileName(FileName))
                                                 End If
                                             End If
                                         ' Move copies only when the archive has no file of that
                                         ' name, and deletes the source once the archive holds it.
                                         Case MyWorkedFileStates.MoveAfterWork
                                             If Not System.IO.File.Exists(AddBackslash(AblagePfad, "\") & ExtractFileName(FileName)) Then
-                                                MYBOOLRESULT1 = MyFileCopy(FileName, AddBackslash(AblagePfad, "\") & ExtractFileName(FileName))
+                                                PdfKopiert = MyFileCopy(FileName, AddBackslash(AblagePfad, "\") & ExtractFileName(FileName))
                                             End If
                                             If System.IO.File.Exists(AddBackslash(AblagePfad, "\") & ExtractFileName(FileName)) Then File_Delete(FileName)
                                         Case MyWorkedFileStates.NoFunktion
@@ -993,7 +988,7 @@ Public Class FrmHauptform
     Private Sub StartSyncing(BeQuiet As Boolean)
         Dim I As Integer = 0
         Dim SearchPath As String = ""
-        Dim MyMandant As String
+        Dim Variante As String
         If RunConnectionStrg = "" Then
             Exit Sub
         End If
@@ -1007,7 +1002,7 @@ Public Class FrmHauptform
 
         ListView1.Items.Clear()
 
-        MyMandant = Get_InI("Settings", "Variante", "0", "")
+        Variante = Get_InI("Settings", "Variante", "0", "")
 
         ComboBox2.Items.Clear()
         ' The combo index serves as the n of the "MandantSettings n" INI section in both branches.
@@ -1017,7 +1012,7 @@ Public Class FrmHauptform
         SpaltenNamen = Get_All_Fields("Auftrag")
 
 
-        If MyMandant = "0" Then
+        If Variante = "0" Then
             'Es geht nur um das aktuellen Mandanten
             Verarbeite_SYRINEX_Datenbank()
         Else
@@ -1186,7 +1181,6 @@ Public Class FrmHauptform
         Dim MyDBCon As OdbcConnection
         Dim MyDBCom As OdbcCommand
         Dim MyDBReader As OdbcDataReader
-        Dim AFSDBConnection As String = RunConnectionStrg
         Dim SQLFilter As String = ""
         Dim Dir_OK As Boolean = False
 
@@ -1231,14 +1225,14 @@ Public Class FrmHauptform
                 If (My.Computer.FileSystem.DirectoryExists(SearchPath)) Then
                     If KeineWeiterenDatensaetze() Then Exit For
                     Dim MyEmailFileName As String = Get_SYRINEX_InI("MANDANT", "EMAILFILENAME", "")
-                    Dim MyEmailExstension As Integer = CInt(Get_SYRINEX_InI("MANDANT", "Versand_MWST", "0"))
+                    Dim VersandMwSt As Integer = CInt(Get_SYRINEX_InI("MANDANT", "Versand_MWST", "0"))
                     Dim SourcePath As String = Get_InI("MandantSettings" & listindex, "Source", "", "")
                     Dim TargetPath As String = Get_InI("MandantSettings" & listindex, "Target", "", "")
                     Dim UpdateMode As Boolean = IsUpdateMode(listindex)
 
-                    ' MyEmailExstension is an Integer here, so IsNumeric is always True and only
+                    ' VersandMwSt is an Integer here, so IsNumeric is always True and only
                     ' TargetPath <> "" decides.
-                    If (MyEmailFileName <> "" Or IsNumeric(MyEmailExstension)) And
+                    If (MyEmailFileName <> "" Or IsNumeric(VersandMwSt)) And
                         TargetPath <> "" Then
                         Try
 
@@ -1272,7 +1266,7 @@ Public Class FrmHauptform
                                 End If
                             End If
 
-                            MyDBCon = New OdbcConnection(AFSDBConnection)
+                            MyDBCon = New OdbcConnection(RunConnectionStrg)
                             MyDBCon.Open()
                             Try
 
@@ -1280,16 +1274,14 @@ Public Class FrmHauptform
                                 MyDBReader = MyDBCom.ExecuteReader()
                                 While MyDBReader.Read()
                                     Dim MyOutFileName As String = Generate_FileName(MyEmailFileName, MyDBReader)
-                                    ' Despite its name, this is the PDF expected in the mandant's
-                                    ' Source folder, not the ZIP target.
-                                    Dim TargetFileName = AddBackslash(SourcePath, "\") & MyOutFileName
+                                    Dim SourceFileName = AddBackslash(SourcePath, "\") & MyOutFileName
                                     Button1.Select()
                                     MyRetVal = ""
                                     If CancelRunning Then
                                         Exit While
                                     End If
 
-                                    MyRetVal = Run_SYRINEX_Datensatz(listindex, MyDBReader("Auftrag").ToString, TargetFileName, MyEmailExstension, TargetPath, UpdateMode)
+                                    MyRetVal = Run_SYRINEX_Datensatz(listindex, MyDBReader("Auftrag").ToString, SourceFileName, VersandMwSt, TargetPath, UpdateMode)
                                     AddListviewEntry(listindex, "Auftrag Nr: " & MyDBReader("Auftrag").ToString & " " & MyRetVal)
                                     ' Only the exact "DATEI verarbeitet" status counts as a
                                     ' success.
@@ -1330,7 +1322,6 @@ Public Class FrmHauptform
         Dim MyDBCon As OdbcConnection
         Dim MyDBCom As OdbcCommand
         Dim MyDBReader As OdbcDataReader
-        Dim AFSDBConnection As String = MdlMain.RunConnectionStrg
 
         Dim FileBaseName As String = ""
         Dim SQLFilter As String = ""
@@ -1347,10 +1338,10 @@ Public Class FrmHauptform
             Dim TempTarget = Get_InI("MandantSettings" & Mandant, "Target", "", "")
             Dim MyMandantId = Get_InI("MandantSettings" & Mandant, "MandantID", "", "")
             Dim MyEmailFileName As String = Get_SYRINEX_InI("MANDANT", "EMAILFILENAME", "")
-            Dim MyEmailExstension = Get_SYRINEX_InI("MANDANT", "Versand_MWST", "0")
+            Dim VersandMwSt = Get_SYRINEX_InI("MANDANT", "Versand_MWST", "0")
             Dim UpdateMode As Boolean = IsUpdateMode(Mandant)
             ' Auftrags-ID finden
-            If ((MyEmailFileName <> "" Or IsNumeric(MyEmailExstension)) And TempTarget <> "") Then
+            If ((MyEmailFileName <> "" Or IsNumeric(VersandMwSt)) And TempTarget <> "") Then
                 If File.Exists(FileName) And IsNumeric(MyMandantId) And TempTarget <> "" Then
                     If My.Computer.FileSystem.DirectoryExists(TempTarget) Then
 
@@ -1366,7 +1357,7 @@ Public Class FrmHauptform
 
                             SQLFilter = "SELECT " & SpaltenNamen & " FROM `Auftrag` where (" & myWhere & ") ORDER BY `Auftrag` DESC Limit 0,1"
                         End If
-                        MyDBCon = New OdbcConnection(AFSDBConnection)
+                        MyDBCon = New OdbcConnection(RunConnectionStrg)
                         MyDBCon.Open()
 
                         Try
@@ -1382,12 +1373,7 @@ Public Class FrmHauptform
                                         If CancelRunning Then
                                             Exit While
                                         End If
-                                        MyRetVal = Run_SYRINEX_Datensatz(Mandant, MyDBReader("Auftrag").ToString, FileName, MyEmailExstension, TempTarget, UpdateMode)
-                                        If MyRetVal = "DATEI verarbeitet" Then
-                                        ElseIf MyRetVal = "ERROR: ZipFile bereits erstellt" Then
-                                            MyRetVal = MyRetVal
-                                        End If
-
+                                        MyRetVal = Run_SYRINEX_Datensatz(Mandant, MyDBReader("Auftrag").ToString, FileName, VersandMwSt, TempTarget, UpdateMode)
                                         If KeineWeiterenDatensaetze() Then Exit While
                                     End While
                                 Else
@@ -1463,8 +1449,7 @@ Public Class FrmHauptform
                 Dim MyDBCon As OdbcConnection
                 Dim MyDBCom As OdbcCommand
                 Dim MyDBReader As OdbcDataReader
-                Dim AFSDBConnection As String = RunConnectionStrg
-                MyDBCon = New OdbcConnection(AFSDBConnection)
+                        MyDBCon = New OdbcConnection(RunConnectionStrg)
                 MyDBCon.Open()
 
                 Try
