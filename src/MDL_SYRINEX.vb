@@ -26,13 +26,12 @@ Module MDL_SYRINEX
         ' ODBC Verbindungsstring
         Dim MyConnection As OdbcConnection
 
-        Dim RunConnection As String = RunConnectionStrg
 
         ' IsNumeric restricts ArtikelID to a numeric string before it is placed in the IN list.
         ' Otherwise all five slots stay Nothing.
         If IsNumeric(ArtikelID) Then
             Try
-                MyConnection = New OdbcConnection(RunConnection)
+                MyConnection = New OdbcConnection(RunConnectionStrg)
                 MyConnection.Open()
                 Try
 
@@ -180,7 +179,6 @@ Module MDL_SYRINEX
         ' ODBC Verbindungsstring
         Dim MyConnection As OdbcConnection
 
-        Dim RunConnection As String = RunConnectionStrg
 
         ' Without a valid date the fixed rates 19, 7 and 0 are returned. With a valid date but a
         ' failed query, the slots stay 0.
@@ -190,7 +188,7 @@ Module MDL_SYRINEX
             arrMwSt(2) = 0
         Else
             Try
-                MyConnection = New OdbcConnection(RunConnection)
+                MyConnection = New OdbcConnection(RunConnectionStrg)
                 MyConnection.Open()
                 Try
 
@@ -249,7 +247,6 @@ Module MDL_SYRINEX
         ' ODBC Verbindungsstring
         Dim MyConnection As OdbcConnection
 
-        Dim RunConnection As String = RunConnectionStrg
 
         If IsNumeric(ArtikelID) Then
             Dim strSelect As String
@@ -264,7 +261,7 @@ Module MDL_SYRINEX
 
             Try
 
-                MyConnection = New OdbcConnection(RunConnection)
+                MyConnection = New OdbcConnection(RunConnectionStrg)
                 MyConnection.Open()
                 Try
 
@@ -297,25 +294,24 @@ Module MDL_SYRINEX
         Return myReturn
     End Function
 
-    Public Function SYRINEX_Get_AutragArten(DefaultValue As String) As String
+    Public Function SYRINEX_Get_AutragArten(Art As String) As String
         ' ODBC Verbindungsstring
         Dim MyConnection As OdbcConnection
 
-        Dim RunConnection As String = RunConnectionStrg
         Dim strSelect As String
         Dim Bezeichnung As String = ""
 
-        ' The query is built first but only runs for a numeric DefaultValue. Otherwise "" is
+        ' The query is built first but only runs for a numeric Art. Otherwise "" is
         ' returned.
         If Get_ServerTyp() = 0 Then
-            strSelect = "SELECT * FROM [Auftrag_Art] WHERE ([Art] IN (" & DefaultValue & "))"
+            strSelect = "SELECT * FROM [Auftrag_Art] WHERE ([Art] IN (" & Art & "))"
         Else
-            strSelect = "SELECT * FROM `auftrag_art` WHERE (`Art` IN (" & DefaultValue & "))"
+            strSelect = "SELECT * FROM `auftrag_art` WHERE (`Art` IN (" & Art & "))"
         End If
 
-        If IsNumeric(DefaultValue) Then
+        If IsNumeric(Art) Then
             Try
-                MyConnection = New OdbcConnection(RunConnection)
+                MyConnection = New OdbcConnection(RunConnectionStrg)
                 MyConnection.Open()
 
                 Try
@@ -353,7 +349,6 @@ Module MDL_SYRINEX
         ' ODBC Verbindungsstring
         Dim MyConnection As OdbcConnection
 
-        Dim RunConnection As String = RunConnectionStrg
 
         If IsNumeric(ZahlungsID) Then
             Dim strSelect As String
@@ -364,7 +359,7 @@ Module MDL_SYRINEX
             End If
 
             Try
-                MyConnection = New OdbcConnection(RunConnection)
+                MyConnection = New OdbcConnection(RunConnectionStrg)
                 MyConnection.Open()
                 Try
 
@@ -403,7 +398,6 @@ Module MDL_SYRINEX
         ' ODBC Verbindungsstring
         Dim MyConnection As OdbcConnection
 
-        Dim RunConnection As String = RunConnectionStrg
         If IsNumeric(MandantID) Then
             Dim strSelect As String
             If Get_ServerTyp() = 0 Then
@@ -413,7 +407,7 @@ Module MDL_SYRINEX
             End If
 
             Try
-                MyConnection = New OdbcConnection(RunConnection)
+                MyConnection = New OdbcConnection(RunConnectionStrg)
                 MyConnection.Open()
                 Try
 
@@ -474,7 +468,6 @@ Module MDL_SYRINEX
         ' ODBC Verbindungsstring
         Dim MyConnection As OdbcConnection
 
-        Dim RunConnection As String = RunConnectionStrg
         If IsNumeric(AdressenID) Then
             Dim strSelect As String
 
@@ -485,7 +478,7 @@ Module MDL_SYRINEX
             End If
 
             Try
-                MyConnection = New OdbcConnection(RunConnection)
+                MyConnection = New OdbcConnection(RunConnectionStrg)
                 MyConnection.Open()
                 Try
 
@@ -547,7 +540,6 @@ Module MDL_SYRINEX
         ' ODBC Verbindungsstring
         Dim MyConnection As OdbcConnection
 
-        Dim RunConnection As String = RunConnectionStrg
         If IsNumeric(MandantID) Then
             Dim strSelect As String
 
@@ -558,7 +550,7 @@ Module MDL_SYRINEX
             End If
 
             Try
-                MyConnection = New OdbcConnection(RunConnection)
+                MyConnection = New OdbcConnection(RunConnectionStrg)
                 MyConnection.Open()
                 Try
 
@@ -592,12 +584,11 @@ Module MDL_SYRINEX
         ' ODBC Verbindungsstring
         Dim MyConnection As OdbcConnection
 
-        Dim RunConnection As String = RunConnectionStrg
 
         If IsNumeric(WarengruppeID) Then
 
             Try
-                MyConnection = New OdbcConnection(RunConnection)
+                MyConnection = New OdbcConnection(RunConnectionStrg)
                 MyConnection.Open()
                 Try
                     Dim strSelect As String
@@ -649,9 +640,9 @@ Module MDL_SYRINEX
 
             Dim myArray() As String = Split(myValue, "-")
 
-            Dim myDay As String = myArray(0)
+            Dim myYear As String = myArray(0)
             Dim myMonth As String = myArray(1)
-            Dim myYear As String = myArray(2)
+            Dim myDay As String = myArray(2)
 
             SYRINEX_FormatiereDatum = Replace(myFormat, "MM", myMonth)
             SYRINEX_FormatiereDatum = Replace(SYRINEX_FormatiereDatum, "DD", myDay)
@@ -675,7 +666,6 @@ Module MDL_SYRINEX
         ' ODBC Verbindungsstring
         Dim MyConnection As OdbcConnection
 
-        Dim RunConnection As String = RunConnectionStrg
 
         If IsNumeric(AuftragsID) Then
             Dim strSelect As String
@@ -686,7 +676,7 @@ Module MDL_SYRINEX
             End If
 
             Try
-                MyConnection = New OdbcConnection(RunConnection)
+                MyConnection = New OdbcConnection(RunConnectionStrg)
                 MyConnection.Open()
 
                 Try
@@ -772,7 +762,6 @@ Module MDL_SYRINEX
         ' ODBC Verbindungsstring
         Dim MyConnection As OdbcConnection
 
-        Dim RunConnection As String = RunConnectionStrg
 
         If IsNumeric(Wert) Then
             Dim strSelect As String
@@ -783,7 +772,7 @@ Module MDL_SYRINEX
             End If
 
             Try
-                MyConnection = New OdbcConnection(RunConnection)
+                MyConnection = New OdbcConnection(RunConnectionStrg)
                 MyConnection.Open()
                 Try
 
@@ -843,7 +832,6 @@ Module MDL_SYRINEX
         ' ODBC Verbindungsstring
         Dim MyConnection As OdbcConnection
 
-        Dim RunConnection As String = RunConnectionStrg
         Dim strSelect As String
         Dim Bezeichnung As String = ""
 
@@ -856,7 +844,7 @@ Module MDL_SYRINEX
             End If
 
             Try
-                MyConnection = New OdbcConnection(RunConnection)
+                MyConnection = New OdbcConnection(RunConnectionStrg)
                 MyConnection.Open()
 
                 Try
@@ -931,7 +919,6 @@ Module MDL_SYRINEX
         ' ODBC Verbindungsstring
         Dim MyConnection As OdbcConnection
 
-        Dim RunConnection As String = RunConnectionStrg
 
         Try
             Dim strSelect As String
@@ -953,7 +940,7 @@ Module MDL_SYRINEX
                 End If
             End If
 
-            MyConnection = New OdbcConnection(RunConnection)
+            MyConnection = New OdbcConnection(RunConnectionStrg)
             MyConnection.Open()
             Try
 
@@ -1008,9 +995,8 @@ Module MDL_SYRINEX
     Public Function Test_ImportConnection() As String
         Dim myReturn As String = ""
 
-        ' The value is True when the INI holds "0" and is passed as myDirekt. So "0" selects
-        ' Uid/Pwd login, and any other value selects Trusted_Connection.
-        Dim myWindowsAnmeldung As Boolean = IIf(Get_InI("ImportDB", "Windowsanmeldung", "1", "") = "0", True, False)
+        ' The INI value "0" selects Uid/Pwd login, and any other value selects Trusted_Connection.
+        Dim myDirekt As Boolean = IIf(Get_InI("ImportDB", "Windowsanmeldung", "1", "") = "0", True, False)
         Dim myServer As String = Get_InI("ImportDB", "Server", "", "")
         Dim myDatenbank As String = Get_InI("ImportDB", "Datenbank", "", "")
         Dim myPort As String = Get_InI("ImportDB", "Port", "", "")
@@ -1025,7 +1011,7 @@ Module MDL_SYRINEX
         If myPasswort <> "" Then myPasswort = MdlVerschluesseln.Decrypt(myPasswort)
         ' Without a configured table nothing is tested, and "" is returned.
         If myTabelle <> "" Then
-            Dim myTestCon As String = Get_MSSQLConnectionStrg(myServer, myDatenbank, myPort, myBenutzername, myPasswort, myWindowsAnmeldung)
+            Dim myTestCon As String = Get_MSSQLConnectionStrg(myServer, myDatenbank, myPort, myBenutzername, myPasswort, myDirekt)
             If myTestCon <> "" Then
                 Try
                     ' The table name is bracket-quoted with "]" doubled, so "Ab]c" becomes

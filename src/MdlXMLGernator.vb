@@ -28,8 +28,6 @@ Module MdlXMLGernator
         Dim XML_xsi As String = "http://www.w3.org/2001/XMLSchema-instance"
         Dim XML_schemaLocation = "http://xml.datev.de/bedi/tps/document/v05.0 document_v050.xsd"
         Dim XML_URL As String = "http://xml.datev.de/bedi/tps/document/v05.0"
-        Dim GeneratingSystem As String
-        GeneratingSystem = PKtName
 
         If Blnfile_Delete = True Then
             Try
@@ -46,7 +44,7 @@ Module MdlXMLGernator
                 xmSettings.WriteAttributeString("xmlns:xsi", XML_xsi)
                 xmSettings.WriteAttributeString("xsi:schemaLocation", XML_schemaLocation)
                 xmSettings.WriteAttributeString("version", "5.0")
-                xmSettings.WriteAttributeString("generating_system", GeneratingSystem)
+                xmSettings.WriteAttributeString("generating_system", PKtName)
 
                 xmSettings.WriteStartElement("header")
                 xmSettings.WriteStartElement("date")
@@ -116,8 +114,6 @@ Module MdlXMLGernator
         Dim XML_schemaLocation = "http://xml.datev.de/bedi/tps/document/v05.0 Document_v050.xsd"
         Dim XML_URL As String = "http://xml.datev.de/bedi/tps/document/v05.0"
         Dim XML_xsi As String = "http://www.w3.org/2001/XMLSchema-instance"
-        Dim GeneratingSystem As String
-        GeneratingSystem = PKtName
         If Blnfile_Delete = True Then
             Try
                 Dim xmSettings As New System.Xml.XmlTextWriter(FileName, System.Text.Encoding.UTF8)
@@ -217,8 +213,6 @@ Module MdlXMLGernator
         Dim XML_URL As String = "http://xml.datev.de/bedi/tps/invoice/v050"
         Dim XML_xsi As String = "http://www.w3.org/2001/XMLSchema-instance"
         Dim XML_schemaLocation As String = "http://xml.datev.de/bedi/tps/invoice/v050 Belegverwaltung_online_invoice_v050.xsd"
-        Dim GeneratingSystem As String
-        GeneratingSystem = PKtName
         ' Fixed German notice written as xml_data: the file is a copy for booking only and does
         ' not entitle anyone to deduct input tax.
         Dim xml_data As String = "Kopie nur zur Verbuchung berechtigt nicht zum Vorsteuerabzug"
@@ -239,7 +233,6 @@ Module MdlXMLGernator
         ' result stays False.
         If Blnfile_Delete = True And IsNumeric(AuftragsID) Then
             Try
-                Dim myRunConnectionStrg As String = RunConnectionStrg
                 Dim MySQL As String = ""
                 Dim MyWährung As String
                 Dim GesEntityName As String
@@ -259,7 +252,7 @@ Module MdlXMLGernator
 
                 ' ServerTyp 0 quotes names with square brackets; any other value uses backticks.
                 ServerTyp = Get_ServerTyp()
-                Dim Connection_RUN As New Data.Odbc.OdbcConnection(myRunConnectionStrg)
+                Dim Connection_RUN As New Data.Odbc.OdbcConnection(RunConnectionStrg)
                 Connection_RUN.Open()
                 Try
                     If ServerTyp = 0 Then
@@ -396,7 +389,7 @@ Module MdlXMLGernator
                                 ' A second connection is needed because DR_RUN keeps its reader
                                 ' open on Connection_RUN for the whole time this invoice is
                                 ' written.
-                                Using Connection_Positionen As New Data.Odbc.OdbcConnection(myRunConnectionStrg)
+                                Using Connection_Positionen As New Data.Odbc.OdbcConnection(RunConnectionStrg)
                                 Connection_Positionen.Open()
                                 Try
                                     Dim Command_Positionen As New Data.Odbc.OdbcCommand(MySQL_Positionen, Connection_Positionen)
@@ -909,8 +902,6 @@ Module MdlXMLGernator
         Dim XML_xsi As String = "http://www.w3.org/2001/XMLSchema-instance"
         Dim XML_schemaLocation As String = "http://xml.datev.de/bedi/tps/ledger/v050 Belegverwaltung_online_ledger_import_v050.xsd"
         Dim GesEntityName As String
-        Dim GeneratingSystem As String
-        GeneratingSystem = PKtName
         Dim xml_data As String = "Kopie nur zur Verbuchung berechtigt nicht zum Vorsteuerabzug"
         ' In this function aAUftrag holds the gross sums and aAUftragEpos the net sums per rate
         ' index. That is the reverse of how Create_Invoice_XML uses them.
@@ -941,9 +932,8 @@ Module MdlXMLGernator
         If Blnfile_Delete = True And IsNumeric(AuftragsID) Then
             Try
                 Dim I As Integer
-                Dim myRunConnectionStrg As String = RunConnectionStrg
                 Dim MySQL As String = ""
-                Dim Connection_RUN As New Data.Odbc.OdbcConnection(myRunConnectionStrg)
+                Dim Connection_RUN As New Data.Odbc.OdbcConnection(RunConnectionStrg)
                 Connection_RUN.Open()
                 Try
                     If Get_ServerTyp() = 0 Then
@@ -1153,7 +1143,7 @@ Module MdlXMLGernator
                             xmSettings.WriteAttributeString("xsi:schemaLocation", XML_schemaLocation)
                             xmSettings.WriteAttributeString("version", "5.0")
                             xmSettings.WriteAttributeString("generator_info", GesEntityName)
-                            xmSettings.WriteAttributeString("generating_system", GeneratingSystem)
+                            xmSettings.WriteAttributeString("generating_system", PKtName)
                             xmSettings.WriteAttributeString("xml_data", xml_data)
                             ' consolidate groups all entries of this invoice under one id, one
                             ' date and one gross amount.
@@ -1167,8 +1157,7 @@ Module MdlXMLGernator
                             ' rate of that index. For example, 124.95 at index 0 and 50.00 at
                             ' index 2 give two entries and a consolidated amount of 174.95.
                             For I = 0 To 2
-                                Dim tmp As Double = aAUftrag(I)
-                                If tmp > 0 Then
+                                If aAUftrag(I) > 0 Then
                                     Dim tmp_Summe As String = FormatiereBetrag(aAUftrag(I))
                                     Dim Tax As String = FormatiereBetrag(arrTax(I))
                                     Dim Skonto1 As Boolean = False : Dim Skonto2 As Boolean = False

@@ -20,7 +20,6 @@ Module mdlDatabase
     End Function
 
     Function Get_Import_Fields(TabellenName As String) As String
-        Dim RunConnectionStrg As String = MdlMain.RunConnectionStrg
         Dim sqlConn As OdbcConnection
         Dim mySQL As String
         Dim ServerTyp As Integer
@@ -119,7 +118,6 @@ Module mdlDatabase
     ''' same change in the other.
     ''' </summary>
     Function Get_All_Fields(TabellenName As String) As String
-        Dim RunConnectionStrg As String = MdlMain.RunConnectionStrg
         Dim sqlConn As OdbcConnection
         Dim mySQL As String
         Dim ServerTyp As Integer
@@ -436,11 +434,11 @@ Module mdlDatabase
             TestOdbcConnection = False
         Else
             Try
-                Dim ADOConnection As New OdbcConnection(ConnectionStrg)
+                Dim OdbcVerbindung As New OdbcConnection(ConnectionStrg)
                 ' The connection is opened and closed right away. Any failure during Open is
                 ' reported as False rather than thrown.
-                ADOConnection.Open()
-                ADOConnection.Close()
+                OdbcVerbindung.Open()
+                OdbcVerbindung.Close()
                 TestOdbcConnection = True
             Catch ex As Exception
                 TestOdbcConnection = False
