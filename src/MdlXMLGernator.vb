@@ -217,9 +217,9 @@ Module MdlXMLGernator
         ' not entitle anyone to deduct input tax.
         Dim xml_data As String = "Kopie nur zur Verbuchung berechtigt nicht zum Vorsteuerabzug"
 
-        Dim aAUftragEpos(2) As Double
-        Dim aAUftrag(2) As Double
-        Dim aAUftrag_Tax(2) As Double
+        Dim aAuftragMwSt(2) As Double
+        Dim aAuftragNetto(2) As Double
+        Dim aAuftragBrutto(2) As Double
 
         Dim VersandSumme(4) As Double
 
@@ -439,13 +439,9 @@ Module MdlXMLGernator
                                                             xmSettings.WriteAttributeString("gross_price_line_amount", FormatiereBetrag(PositionsArtikelbrutto))
                                                             xmSettings.WriteAttributeString("net_price_line_amount", FormatiereBetrag(PositionsArtikelnetto))
                                                             xmSettings.WriteAttributeString("currency", CurrencyCode)
-                                                            ' In this function aAUftrag_Tax collects gross,
-                                                            ' aAUftrag net and aAUftragEpos tax per rate index.
-                                                            ' The totals block reads them with exactly these
-                                                            ' meanings.
-                                                            aAUftrag_Tax(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
-                                                            aAUftrag(PositionsArtikelMwstNummer) += PositionsArtikelnetto
-                                                            aAUftragEpos(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
+                                                            aAuftragBrutto(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
+                                                            aAuftragNetto(PositionsArtikelMwstNummer) += PositionsArtikelnetto
+                                                            aAuftragMwSt(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
                                                         Case "2" 'Rechnung MWST zzgl.
                                                             PositionsArtikelnetto = CDbl(DR_Positionen.Item("Anzahl") * DR_Positionen.Item("Preis"))
                                                             ' Net plus tax: 2 × 50.00 = 100.00 net at a rate of
@@ -457,9 +453,9 @@ Module MdlXMLGernator
                                                             xmSettings.WriteAttributeString("gross_price_line_amount", FormatiereBetrag(PositionsArtikelbrutto))
                                                             xmSettings.WriteAttributeString("net_price_line_amount", FormatiereBetrag(PositionsArtikelnetto))
                                                             xmSettings.WriteAttributeString("currency", CurrencyCode)
-                                                            aAUftrag_Tax(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
-                                                            aAUftrag(PositionsArtikelMwstNummer) += PositionsArtikelnetto
-                                                            aAUftragEpos(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
+                                                            aAuftragBrutto(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
+                                                            aAuftragNetto(PositionsArtikelMwstNummer) += PositionsArtikelnetto
+                                                            aAuftragMwSt(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
                                                         ' Cases 3 to 5 write a rate of 0 but still book the
                                                         ' amount under the article's rate index, so the
                                                         ' index must be valid here as well.
@@ -473,9 +469,9 @@ Module MdlXMLGernator
                                                             xmSettings.WriteAttributeString("gross_price_line_amount", FormatiereBetrag(PositionsArtikelbrutto))
                                                             xmSettings.WriteAttributeString("net_price_line_amount", FormatiereBetrag(PositionsArtikelnetto))
                                                             xmSettings.WriteAttributeString("currency", CurrencyCode)
-                                                            aAUftrag_Tax(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
-                                                            aAUftrag(PositionsArtikelMwstNummer) += PositionsArtikelnetto
-                                                            aAUftragEpos(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
+                                                            aAuftragBrutto(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
+                                                            aAuftragNetto(PositionsArtikelMwstNummer) += PositionsArtikelnetto
+                                                            aAuftragMwSt(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
                                                         Case "4"
                                                             PositionsArtikelnetto = CDbl(DR_Positionen.Item("Anzahl") * DR_Positionen.Item("Preis"))
                                                             PositionsArtikelbrutto = PositionsArtikelnetto
@@ -485,9 +481,9 @@ Module MdlXMLGernator
                                                             xmSettings.WriteAttributeString("gross_price_line_amount", FormatiereBetrag(PositionsArtikelbrutto))
                                                             xmSettings.WriteAttributeString("net_price_line_amount", FormatiereBetrag(PositionsArtikelnetto))
                                                             xmSettings.WriteAttributeString("currency", CurrencyCode)
-                                                            aAUftrag_Tax(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
-                                                            aAUftrag(PositionsArtikelMwstNummer) += PositionsArtikelnetto
-                                                            aAUftragEpos(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
+                                                            aAuftragBrutto(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
+                                                            aAuftragNetto(PositionsArtikelMwstNummer) += PositionsArtikelnetto
+                                                            aAuftragMwSt(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
 
                                                         Case "5"
                                                             PositionsArtikelnetto = CDbl(DR_Positionen.Item("Anzahl") * DR_Positionen.Item("Preis"))
@@ -498,9 +494,9 @@ Module MdlXMLGernator
                                                             xmSettings.WriteAttributeString("gross_price_line_amount", FormatiereBetrag(PositionsArtikelbrutto))
                                                             xmSettings.WriteAttributeString("net_price_line_amount", FormatiereBetrag(PositionsArtikelnetto))
                                                             xmSettings.WriteAttributeString("currency", CurrencyCode)
-                                                            aAUftrag_Tax(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
-                                                            aAUftrag(PositionsArtikelMwstNummer) += PositionsArtikelnetto
-                                                            aAUftragEpos(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
+                                                            aAuftragBrutto(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
+                                                            aAuftragNetto(PositionsArtikelMwstNummer) += PositionsArtikelnetto
+                                                            aAuftragMwSt(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
                                                     End Select
 
                                                     xmSettings.WriteEndElement() 'price_line_amount
@@ -522,7 +518,7 @@ Module MdlXMLGernator
                                                 ' Art 6 and 11 write their line amounts exactly as
                                                 ' ordinary items do, but subtract those amounts from
                                                 ' the per-rate totals instead of adding them. A line
-                                                ' with net 10.00 at index 0 lowers aAUftrag(0) by
+                                                ' with net 10.00 at index 0 lowers aAuftragNetto(0) by
                                                 ' 10.00.
                                                 Case 6, 11
                                                     xmSettings.WriteStartElement("invoice_item_list")
@@ -539,9 +535,9 @@ Module MdlXMLGernator
                                                             xmSettings.WriteAttributeString("gross_price_line_amount", FormatiereBetrag(PositionsArtikelbrutto))
                                                             xmSettings.WriteAttributeString("net_price_line_amount", FormatiereBetrag(PositionsArtikelnetto))
                                                             xmSettings.WriteAttributeString("currency", CurrencyCode)
-                                                            aAUftrag_Tax(PositionsArtikelMwstNummer) -= PositionsArtikelbrutto
-                                                            aAUftrag(PositionsArtikelMwstNummer) -= PositionsArtikelnetto
-                                                            aAUftragEpos(PositionsArtikelMwstNummer) -= PositionsArtikelbrutto - PositionsArtikelnetto
+                                                            aAuftragBrutto(PositionsArtikelMwstNummer) -= PositionsArtikelbrutto
+                                                            aAuftragNetto(PositionsArtikelMwstNummer) -= PositionsArtikelnetto
+                                                            aAuftragMwSt(PositionsArtikelMwstNummer) -= PositionsArtikelbrutto - PositionsArtikelnetto
                                                         Case "2" 'Rechnung MWST zzgl.
                                                             PositionsArtikelnetto = CDbl(DR_Positionen.Item("Anzahl") * DR_Positionen.Item("Preis"))
                                                             PositionsArtikelbrutto = PositionsArtikelnetto * (1 + (arrTax(PositionsArtikelMwstNummer) / 100))
@@ -551,9 +547,9 @@ Module MdlXMLGernator
                                                             xmSettings.WriteAttributeString("gross_price_line_amount", FormatiereBetrag(PositionsArtikelbrutto))
                                                             xmSettings.WriteAttributeString("net_price_line_amount", FormatiereBetrag(PositionsArtikelnetto))
                                                             xmSettings.WriteAttributeString("currency", CurrencyCode)
-                                                            aAUftrag_Tax(PositionsArtikelMwstNummer) -= PositionsArtikelbrutto
-                                                            aAUftrag(PositionsArtikelMwstNummer) -= PositionsArtikelnetto
-                                                            aAUftragEpos(PositionsArtikelMwstNummer) -= PositionsArtikelbrutto - PositionsArtikelnetto
+                                                            aAuftragBrutto(PositionsArtikelMwstNummer) -= PositionsArtikelbrutto
+                                                            aAuftragNetto(PositionsArtikelMwstNummer) -= PositionsArtikelnetto
+                                                            aAuftragMwSt(PositionsArtikelMwstNummer) -= PositionsArtikelbrutto - PositionsArtikelnetto
                                                         Case "3" 'Innerhalb EU steuerfei
                                                             PositionsArtikelnetto = CDbl(DR_Positionen.Item("Anzahl") * DR_Positionen.Item("Preis"))
                                                             PositionsArtikelbrutto = PositionsArtikelnetto
@@ -564,9 +560,9 @@ Module MdlXMLGernator
                                                             xmSettings.WriteAttributeString("gross_price_line_amount", FormatiereBetrag(PositionsArtikelbrutto))
                                                             xmSettings.WriteAttributeString("net_price_line_amount", FormatiereBetrag(PositionsArtikelnetto))
                                                             xmSettings.WriteAttributeString("currency", CurrencyCode)
-                                                            aAUftrag_Tax(PositionsArtikelMwstNummer) -= PositionsArtikelbrutto
-                                                            aAUftrag(PositionsArtikelMwstNummer) -= PositionsArtikelnetto
-                                                            aAUftragEpos(PositionsArtikelMwstNummer) -= PositionsArtikelbrutto - PositionsArtikelnetto
+                                                            aAuftragBrutto(PositionsArtikelMwstNummer) -= PositionsArtikelbrutto
+                                                            aAuftragNetto(PositionsArtikelMwstNummer) -= PositionsArtikelnetto
+                                                            aAuftragMwSt(PositionsArtikelMwstNummer) -= PositionsArtikelbrutto - PositionsArtikelnetto
                                                         Case "4"
                                                             PositionsArtikelnetto = CDbl(DR_Positionen.Item("Anzahl") * DR_Positionen.Item("Preis"))
                                                             PositionsArtikelbrutto = PositionsArtikelnetto
@@ -576,9 +572,9 @@ Module MdlXMLGernator
                                                             xmSettings.WriteAttributeString("gross_price_line_amount", FormatiereBetrag(PositionsArtikelbrutto))
                                                             xmSettings.WriteAttributeString("net_price_line_amount", FormatiereBetrag(PositionsArtikelnetto))
                                                             xmSettings.WriteAttributeString("currency", CurrencyCode)
-                                                            aAUftrag_Tax(PositionsArtikelMwstNummer) -= PositionsArtikelbrutto
-                                                            aAUftrag(PositionsArtikelMwstNummer) -= PositionsArtikelnetto
-                                                            aAUftragEpos(PositionsArtikelMwstNummer) -= PositionsArtikelbrutto - PositionsArtikelnetto
+                                                            aAuftragBrutto(PositionsArtikelMwstNummer) -= PositionsArtikelbrutto
+                                                            aAuftragNetto(PositionsArtikelMwstNummer) -= PositionsArtikelnetto
+                                                            aAuftragMwSt(PositionsArtikelMwstNummer) -= PositionsArtikelbrutto - PositionsArtikelnetto
 
                                                         Case "5"
                                                             PositionsArtikelnetto = CDbl(DR_Positionen.Item("Anzahl") * DR_Positionen.Item("Preis"))
@@ -589,9 +585,9 @@ Module MdlXMLGernator
                                                             xmSettings.WriteAttributeString("gross_price_line_amount", FormatiereBetrag(PositionsArtikelbrutto))
                                                             xmSettings.WriteAttributeString("net_price_line_amount", FormatiereBetrag(PositionsArtikelnetto))
                                                             xmSettings.WriteAttributeString("currency", CurrencyCode)
-                                                            aAUftrag_Tax(PositionsArtikelMwstNummer) -= PositionsArtikelbrutto
-                                                            aAUftrag(PositionsArtikelMwstNummer) -= PositionsArtikelnetto
-                                                            aAUftragEpos(PositionsArtikelMwstNummer) -= PositionsArtikelbrutto - PositionsArtikelnetto
+                                                            aAuftragBrutto(PositionsArtikelMwstNummer) -= PositionsArtikelbrutto
+                                                            aAuftragNetto(PositionsArtikelMwstNummer) -= PositionsArtikelnetto
+                                                            aAuftragMwSt(PositionsArtikelMwstNummer) -= PositionsArtikelbrutto - PositionsArtikelnetto
                                                     End Select
 
                                                     xmSettings.WriteEndElement() 'price_line_amount
@@ -626,9 +622,9 @@ Module MdlXMLGernator
                                                             xmSettings.WriteAttributeString("gross_price_line_amount", FormatiereBetrag(PositionsArtikelbrutto))
                                                             xmSettings.WriteAttributeString("net_price_line_amount", FormatiereBetrag(PositionsArtikelnetto))
                                                             xmSettings.WriteAttributeString("currency", CurrencyCode)
-                                                            aAUftrag_Tax(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
-                                                            aAUftrag(PositionsArtikelMwstNummer) += PositionsArtikelnetto
-                                                            aAUftragEpos(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
+                                                            aAuftragBrutto(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
+                                                            aAuftragNetto(PositionsArtikelMwstNummer) += PositionsArtikelnetto
+                                                            aAuftragMwSt(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
                                                         Case "2" 'Rechnung MWST zzgl.
                                                             PositionsArtikelnetto = CDbl(DR_Positionen.Item("Anzahl") * DR_Positionen.Item("Preis"))
                                                             PositionsArtikelbrutto = PositionsArtikelnetto * (1 + (arrTax(PositionsArtikelMwstNummer) / 100))
@@ -638,9 +634,9 @@ Module MdlXMLGernator
                                                             xmSettings.WriteAttributeString("gross_price_line_amount", FormatiereBetrag(PositionsArtikelbrutto))
                                                             xmSettings.WriteAttributeString("net_price_line_amount", FormatiereBetrag(PositionsArtikelnetto))
                                                             xmSettings.WriteAttributeString("currency", CurrencyCode)
-                                                            aAUftrag_Tax(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
-                                                            aAUftrag(PositionsArtikelMwstNummer) += PositionsArtikelnetto
-                                                            aAUftragEpos(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
+                                                            aAuftragBrutto(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
+                                                            aAuftragNetto(PositionsArtikelMwstNummer) += PositionsArtikelnetto
+                                                            aAuftragMwSt(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
                                                         Case "3" 'Innerhalb EU steuerfei
                                                             PositionsArtikelnetto = CDbl(DR_Positionen.Item("Anzahl") * DR_Positionen.Item("Preis"))
                                                             PositionsArtikelbrutto = PositionsArtikelnetto
@@ -651,9 +647,9 @@ Module MdlXMLGernator
                                                             xmSettings.WriteAttributeString("gross_price_line_amount", FormatiereBetrag(PositionsArtikelbrutto))
                                                             xmSettings.WriteAttributeString("net_price_line_amount", FormatiereBetrag(PositionsArtikelnetto))
                                                             xmSettings.WriteAttributeString("currency", CurrencyCode)
-                                                            aAUftrag_Tax(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
-                                                            aAUftrag(PositionsArtikelMwstNummer) += PositionsArtikelnetto
-                                                            aAUftragEpos(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
+                                                            aAuftragBrutto(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
+                                                            aAuftragNetto(PositionsArtikelMwstNummer) += PositionsArtikelnetto
+                                                            aAuftragMwSt(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
                                                         Case "4"
                                                             PositionsArtikelnetto = CDbl(DR_Positionen.Item("Anzahl") * DR_Positionen.Item("Preis"))
                                                             PositionsArtikelbrutto = PositionsArtikelnetto
@@ -663,9 +659,9 @@ Module MdlXMLGernator
                                                             xmSettings.WriteAttributeString("gross_price_line_amount", FormatiereBetrag(PositionsArtikelbrutto))
                                                             xmSettings.WriteAttributeString("net_price_line_amount", FormatiereBetrag(PositionsArtikelnetto))
                                                             xmSettings.WriteAttributeString("currency", CurrencyCode)
-                                                            aAUftrag_Tax(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
-                                                            aAUftrag(PositionsArtikelMwstNummer) += PositionsArtikelnetto
-                                                            aAUftragEpos(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
+                                                            aAuftragBrutto(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
+                                                            aAuftragNetto(PositionsArtikelMwstNummer) += PositionsArtikelnetto
+                                                            aAuftragMwSt(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
 
                                                         Case "5"
                                                             PositionsArtikelnetto = CDbl(DR_Positionen.Item("Anzahl") * DR_Positionen.Item("Preis"))
@@ -676,9 +672,9 @@ Module MdlXMLGernator
                                                             xmSettings.WriteAttributeString("gross_price_line_amount", FormatiereBetrag(PositionsArtikelbrutto))
                                                             xmSettings.WriteAttributeString("net_price_line_amount", FormatiereBetrag(PositionsArtikelnetto))
                                                             xmSettings.WriteAttributeString("currency", CurrencyCode)
-                                                            aAUftrag_Tax(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
-                                                            aAUftrag(PositionsArtikelMwstNummer) += PositionsArtikelnetto
-                                                            aAUftragEpos(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
+                                                            aAuftragBrutto(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
+                                                            aAuftragNetto(PositionsArtikelMwstNummer) += PositionsArtikelnetto
+                                                            aAuftragMwSt(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
                                                     End Select
 
 
@@ -754,9 +750,9 @@ Module MdlXMLGernator
                                             xmSettings.WriteAttributeString("gross_price_line_amount", FormatiereBetrag(PositionsArtikelbrutto))
                                             xmSettings.WriteAttributeString("net_price_line_amount", FormatiereBetrag(PositionsArtikelnetto))
                                             xmSettings.WriteAttributeString("currency", CurrencyCode)
-                                            aAUftrag_Tax(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
-                                            aAUftrag(PositionsArtikelMwstNummer) += PositionsArtikelnetto
-                                            aAUftragEpos(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
+                                            aAuftragBrutto(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
+                                            aAuftragNetto(PositionsArtikelMwstNummer) += PositionsArtikelnetto
+                                            aAuftragMwSt(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
                                         Case "2" 'Rechnung MWST zzgl.
                                             PositionsArtikelnetto = VersandSumme(I)
                                             PositionsArtikelbrutto = PositionsArtikelnetto * (1 + (arrTax(PositionsArtikelMwstNummer) / 100))
@@ -766,9 +762,9 @@ Module MdlXMLGernator
                                             xmSettings.WriteAttributeString("gross_price_line_amount", FormatiereBetrag(PositionsArtikelbrutto))
                                             xmSettings.WriteAttributeString("net_price_line_amount", FormatiereBetrag(PositionsArtikelnetto))
                                             xmSettings.WriteAttributeString("currency", CurrencyCode)
-                                            aAUftrag_Tax(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
-                                            aAUftrag(PositionsArtikelMwstNummer) += PositionsArtikelnetto
-                                            aAUftragEpos(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
+                                            aAuftragBrutto(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
+                                            aAuftragNetto(PositionsArtikelMwstNummer) += PositionsArtikelnetto
+                                            aAuftragMwSt(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
                                         Case "3" 'Innerhalb EU steuerfei
                                             PositionsArtikelnetto = VersandSumme(I)
                                             PositionsArtikelbrutto = PositionsArtikelnetto
@@ -779,9 +775,9 @@ Module MdlXMLGernator
                                             xmSettings.WriteAttributeString("gross_price_line_amount", FormatiereBetrag(PositionsArtikelbrutto))
                                             xmSettings.WriteAttributeString("net_price_line_amount", FormatiereBetrag(PositionsArtikelnetto))
                                             xmSettings.WriteAttributeString("currency", CurrencyCode)
-                                            aAUftrag_Tax(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
-                                            aAUftrag(PositionsArtikelMwstNummer) += PositionsArtikelnetto
-                                            aAUftragEpos(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
+                                            aAuftragBrutto(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
+                                            aAuftragNetto(PositionsArtikelMwstNummer) += PositionsArtikelnetto
+                                            aAuftragMwSt(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
                                         Case "4"
                                             PositionsArtikelnetto = VersandSumme(I)
                                             PositionsArtikelbrutto = PositionsArtikelnetto
@@ -791,9 +787,9 @@ Module MdlXMLGernator
                                             xmSettings.WriteAttributeString("gross_price_line_amount", FormatiereBetrag(PositionsArtikelbrutto))
                                             xmSettings.WriteAttributeString("net_price_line_amount", FormatiereBetrag(PositionsArtikelnetto))
                                             xmSettings.WriteAttributeString("currency", CurrencyCode)
-                                            aAUftrag_Tax(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
-                                            aAUftrag(PositionsArtikelMwstNummer) += PositionsArtikelnetto
-                                            aAUftragEpos(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
+                                            aAuftragBrutto(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
+                                            aAuftragNetto(PositionsArtikelMwstNummer) += PositionsArtikelnetto
+                                            aAuftragMwSt(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
 
                                         Case "5"
                                             PositionsArtikelnetto = VersandSumme(I)
@@ -804,9 +800,9 @@ Module MdlXMLGernator
                                             xmSettings.WriteAttributeString("gross_price_line_amount", FormatiereBetrag(PositionsArtikelbrutto))
                                             xmSettings.WriteAttributeString("net_price_line_amount", FormatiereBetrag(PositionsArtikelnetto))
                                             xmSettings.WriteAttributeString("currency", CurrencyCode)
-                                            aAUftrag_Tax(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
-                                            aAUftrag(PositionsArtikelMwstNummer) += PositionsArtikelnetto
-                                            aAUftragEpos(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
+                                            aAuftragBrutto(PositionsArtikelMwstNummer) += PositionsArtikelbrutto
+                                            aAuftragNetto(PositionsArtikelMwstNummer) += PositionsArtikelnetto
+                                            aAuftragMwSt(PositionsArtikelMwstNummer) += PositionsArtikelbrutto - PositionsArtikelnetto
                                     End Select
 
 
@@ -845,8 +841,8 @@ Module MdlXMLGernator
                             ' 8.4034, printed as 8.40, yet net_total_amount prints 25.21, not
                             ' 25.20.
                             xmSettings.WriteStartElement("total_amount")
-                            xmSettings.WriteAttributeString("total_gross_amount_excluding_third-party_collection", FormatiereBetrag(aAUftrag_Tax(0) + aAUftrag_Tax(1) + aAUftrag_Tax(2)))
-                            xmSettings.WriteAttributeString("net_total_amount", FormatiereBetrag(aAUftrag(0) + aAUftrag(1) + aAUftrag(2)))
+                            xmSettings.WriteAttributeString("total_gross_amount_excluding_third-party_collection", FormatiereBetrag(aAuftragBrutto(0) + aAuftragBrutto(1) + aAuftragBrutto(2)))
+                            xmSettings.WriteAttributeString("net_total_amount", FormatiereBetrag(aAuftragNetto(0) + aAuftragNetto(1) + aAuftragNetto(2)))
                             xmSettings.WriteAttributeString("currency", CurrencyCode)
 
                             ' Writes one tax_line per rate index with a positive net total,
@@ -854,12 +850,12 @@ Module MdlXMLGernator
                             ' index's items, that index gets no line, although its value still
                             ' counts in the totals above.
                             For I As Integer = 2 To 0 Step -1
-                                If aAUftrag(I) > 0 Then
+                                If aAuftragNetto(I) > 0 Then
                                     xmSettings.WriteStartElement("tax_line")
                                     xmSettings.WriteAttributeString("tax", FormatiereBetrag(arrTax(I)))
-                                    xmSettings.WriteAttributeString("net_price_line_amount", FormatiereBetrag(aAUftrag(I)))
-                                    xmSettings.WriteAttributeString("gross_price_line_amount", FormatiereBetrag(aAUftrag_Tax(I)))
-                                    xmSettings.WriteAttributeString("tax_amount", FormatiereBetrag(aAUftragEpos(I)))
+                                    xmSettings.WriteAttributeString("net_price_line_amount", FormatiereBetrag(aAuftragNetto(I)))
+                                    xmSettings.WriteAttributeString("gross_price_line_amount", FormatiereBetrag(aAuftragBrutto(I)))
+                                    xmSettings.WriteAttributeString("tax_amount", FormatiereBetrag(aAuftragMwSt(I)))
                                     xmSettings.WriteAttributeString("currency", CurrencyCode)
                                     xmSettings.WriteEndElement() 'tax_line
                                 End If
@@ -903,21 +899,19 @@ Module MdlXMLGernator
         Dim XML_schemaLocation As String = "http://xml.datev.de/bedi/tps/ledger/v050 Belegverwaltung_online_ledger_import_v050.xsd"
         Dim GesEntityName As String
         Dim xml_data As String = "Kopie nur zur Verbuchung berechtigt nicht zum Vorsteuerabzug"
-        ' In this function aAUftrag holds the gross sums and aAUftragEpos the net sums per rate
-        ' index. That is the reverse of how Create_Invoice_XML uses them.
-        Dim aAUftragEpos(2) As Double
-        Dim aAUftrag(2) As Double
+        Dim aAuftragNetto(2) As Double
+        Dim aAuftragBrutto(2) As Double
 
-        ' aAUftrag_1 holds the five fees in the order Porto, Verpackung, Versicherung,
-        ' Mindermengenzuschlag, Eilzuschlag. The other six arrays hold those fees split by rate: 2
-        ' and 3 are net and gross for rate index 0, 4 and 5 for index 1, 6 and 7 for index 2.
-        Dim aAUftrag_1(4) As Double
-        Dim aAUftrag_2(4) As Double
-        Dim aAUftrag_3(4) As Double
-        Dim aAUftrag_4(4) As Double
-        Dim aAUftrag_5(4) As Double
-        Dim aAUftrag_6(4) As Double
-        Dim aAUftrag_7(4) As Double
+        ' aVersandkosten holds the five fees in the order Porto, Verpackung, Versicherung,
+        ' Mindermengenzuschlag, Eilzuschlag. The other six arrays hold those fees split by rate
+        ' index, net and gross.
+        Dim aVersandkosten(4) As Double
+        Dim aVersandNetto0(4) As Double
+        Dim aVersandBrutto0(4) As Double
+        Dim aVersandNetto1(4) As Double
+        Dim aVersandBrutto1(4) As Double
+        Dim aVersandNetto2(4) As Double
+        Dim aVersandBrutto2(4) As Double
         Dim arrInfos() As String
         Dim Generator_Info As String
         Dim WährungAuftrag As String
@@ -953,11 +947,11 @@ Module MdlXMLGernator
                         arrTax = SYRINEX_Get_MwSt(FormatiereDatum(DR_RUN.Item("Vorgangsdatum").ToString, "dd.MM.yyyy"))
                         ' A fee that is not numeric keeps its previous value, which is zero for
                         ' the first order row.
-                        If IsNumeric(DR_RUN.Item("Porto")) Then aAUftrag_1(0) = CDbl(DR_RUN.Item("Porto"))
-                        If IsNumeric(DR_RUN.Item("Verpackung")) Then aAUftrag_1(1) = CDbl(DR_RUN.Item("Verpackung"))
-                        If IsNumeric(DR_RUN.Item("Versicherung")) Then aAUftrag_1(2) = CDbl(DR_RUN.Item("Versicherung"))
-                        If IsNumeric(DR_RUN.Item("Mindermengenzuschlag")) Then aAUftrag_1(3) = CDbl(DR_RUN.Item("Mindermengenzuschlag"))
-                        If IsNumeric(DR_RUN.Item("Eilzuschlag")) Then aAUftrag_1(4) = CDbl(DR_RUN.Item("Eilzuschlag"))
+                        If IsNumeric(DR_RUN.Item("Porto")) Then aVersandkosten(0) = CDbl(DR_RUN.Item("Porto"))
+                        If IsNumeric(DR_RUN.Item("Verpackung")) Then aVersandkosten(1) = CDbl(DR_RUN.Item("Verpackung"))
+                        If IsNumeric(DR_RUN.Item("Versicherung")) Then aVersandkosten(2) = CDbl(DR_RUN.Item("Versicherung"))
+                        If IsNumeric(DR_RUN.Item("Mindermengenzuschlag")) Then aVersandkosten(3) = CDbl(DR_RUN.Item("Mindermengenzuschlag"))
+                        If IsNumeric(DR_RUN.Item("Eilzuschlag")) Then aVersandkosten(4) = CDbl(DR_RUN.Item("Eilzuschlag"))
                         Dim Buchtext As String = ""
                         ' Steuer decides how the position sums are read, using the same codes as
                         ' the invoice: 1 gross, 2 net plus tax, 3 to 5 tax-free. Any other value
@@ -968,11 +962,11 @@ Module MdlXMLGernator
                                 ' SYRINEX_Get_Postionen_from_Auftrag must return at least three
                                 ' per-rate sums, which are read as gross here. For example, 119.00
                                 ' at a rate of 19 gives net 100.00.
-                                aAUftrag = SYRINEX_Get_Postionen_from_Auftrag(AuftragsID)
+                                aAuftragBrutto = SYRINEX_Get_Postionen_from_Auftrag(AuftragsID)
                                 'Berechne Netto aus Brutto
-                                aAUftragEpos(0) = aAUftrag(0) / (1 + (arrTax(0) / 100))
-                                aAUftragEpos(1) = aAUftrag(1) / (1 + (arrTax(1) / 100))
-                                aAUftragEpos(2) = aAUftrag(2) / (1 + (arrTax(2) / 100))
+                                aAuftragNetto(0) = aAuftragBrutto(0) / (1 + (arrTax(0) / 100))
+                                aAuftragNetto(1) = aAuftragBrutto(1) / (1 + (arrTax(1) / 100))
+                                aAuftragNetto(2) = aAuftragBrutto(2) / (1 + (arrTax(2) / 100))
                                 'Berechne Netto aus Versandkosten
                                 For I = 0 To 4
                                     ' Versand_MWST picks which array pair receives the fees. Any
@@ -980,121 +974,121 @@ Module MdlXMLGernator
                                     ' completely.
                                     Select Case Versand_MWST
                                         Case 1
-                                            aAUftrag_3(I) = aAUftrag_1(I)
-                                            aAUftrag_2(I) = aAUftrag_1(I) / (1 + (arrTax(0) / 100))
+                                            aVersandBrutto0(I) = aVersandkosten(I)
+                                            aVersandNetto0(I) = aVersandkosten(I) / (1 + (arrTax(0) / 100))
                                         Case 2
-                                            aAUftrag_5(I) = aAUftrag_1(I)
-                                            aAUftrag_4(I) = aAUftrag_1(I) / (1 + (arrTax(1) / 100))
+                                            aVersandBrutto1(I) = aVersandkosten(I)
+                                            aVersandNetto1(I) = aVersandkosten(I) / (1 + (arrTax(1) / 100))
                                         Case 3
-                                            aAUftrag_7(I) = aAUftrag_1(I)
-                                            aAUftrag_6(I) = aAUftrag_1(I) / (1 + (arrTax(2) / 100))
+                                            aVersandBrutto2(I) = aVersandkosten(I)
+                                            aVersandNetto2(I) = aVersandkosten(I) / (1 + (arrTax(2) / 100))
                                     End Select
                                 Next
                                 Buchtext = "incl. MwSt"
                             Case "2" 'Rechnung MWST zzgl.
                                 ' Steuer 2 reads the sums as net and adds the tax: 100.00 at a
                                 ' rate of 19 gives gross 119.00.
-                                aAUftragEpos = SYRINEX_Get_Postionen_from_Auftrag(AuftragsID)
+                                aAuftragNetto = SYRINEX_Get_Postionen_from_Auftrag(AuftragsID)
                                 'Berechne Brutto aus Netto
-                                aAUftrag(0) = aAUftragEpos(0) * (1 + (arrTax(0) / 100))
-                                aAUftrag(1) = aAUftragEpos(1) * (1 + (arrTax(1) / 100))
-                                aAUftrag(2) = aAUftragEpos(2) * (1 + (arrTax(2) / 100))
+                                aAuftragBrutto(0) = aAuftragNetto(0) * (1 + (arrTax(0) / 100))
+                                aAuftragBrutto(1) = aAuftragNetto(1) * (1 + (arrTax(1) / 100))
+                                aAuftragBrutto(2) = aAuftragNetto(2) * (1 + (arrTax(2) / 100))
                                 'Berechne Brutto aus Versankosten
                                 For I = 0 To 4
                                     Select Case Versand_MWST
                                         Case 1
-                                            aAUftrag_2(I) = aAUftrag_1(I)
-                                            aAUftrag_3(I) = aAUftrag_1(I) * (1 + (arrTax(0) / 100))
+                                            aVersandNetto0(I) = aVersandkosten(I)
+                                            aVersandBrutto0(I) = aVersandkosten(I) * (1 + (arrTax(0) / 100))
                                         Case 2
-                                            aAUftrag_4(I) = aAUftrag_1(I)
-                                            aAUftrag_5(I) = aAUftrag_1(I) * (1 + (arrTax(1) / 100))
+                                            aVersandNetto1(I) = aVersandkosten(I)
+                                            aVersandBrutto1(I) = aVersandkosten(I) * (1 + (arrTax(1) / 100))
                                         Case 3
-                                            aAUftrag_6(I) = aAUftrag_1(I)
-                                            aAUftrag_7(I) = aAUftrag_1(I) * (1 + (arrTax(2) / 100))
+                                            aVersandNetto2(I) = aVersandkosten(I)
+                                            aVersandBrutto2(I) = aVersandkosten(I) * (1 + (arrTax(2) / 100))
                                     End Select
                                 Next
                                 Buchtext = "zuzügl. MwSt"
                             Case "3" 'Innerhalb EU steuerfei
                                 ' In the tax-free cases net is copied to gross, and the fees go
                                 ' unchanged into both arrays of their pair.
-                                aAUftragEpos = SYRINEX_Get_Postionen_from_Auftrag(AuftragsID)
+                                aAuftragNetto = SYRINEX_Get_Postionen_from_Auftrag(AuftragsID)
                                 'Berechne Brutto aus Netto
-                                aAUftrag(0) = aAUftragEpos(0)
-                                aAUftrag(1) = aAUftragEpos(1)
-                                aAUftrag(2) = aAUftragEpos(2)
+                                aAuftragBrutto(0) = aAuftragNetto(0)
+                                aAuftragBrutto(1) = aAuftragNetto(1)
+                                aAuftragBrutto(2) = aAuftragNetto(2)
                                 'Berechne Brutto aus Versankosten
                                 For I = 0 To 4
                                     Select Case Versand_MWST
                                         Case 1
-                                            aAUftrag_2(I) = aAUftrag_1(I)
-                                            aAUftrag_3(I) = aAUftrag_1(I)
+                                            aVersandNetto0(I) = aVersandkosten(I)
+                                            aVersandBrutto0(I) = aVersandkosten(I)
                                         Case 2
-                                            aAUftrag_4(I) = aAUftrag_1(I)
-                                            aAUftrag_5(I) = aAUftrag_1(I)
+                                            aVersandNetto1(I) = aVersandkosten(I)
+                                            aVersandBrutto1(I) = aVersandkosten(I)
                                         Case 3
-                                            aAUftrag_6(I) = aAUftrag_1(I)
-                                            aAUftrag_7(I) = aAUftrag_1(I)
+                                            aVersandNetto2(I) = aVersandkosten(I)
+                                            aVersandBrutto2(I) = aVersandkosten(I)
                                     End Select
                                 Next
                                 Buchtext = "innerhalb EU-Steuerfrei"
                             Case "4"
-                                aAUftragEpos = SYRINEX_Get_Postionen_from_Auftrag(AuftragsID)
+                                aAuftragNetto = SYRINEX_Get_Postionen_from_Auftrag(AuftragsID)
                                 'Berechne Brutto aus Netto
-                                aAUftrag(0) = aAUftragEpos(0)
-                                aAUftrag(1) = aAUftragEpos(1)
-                                aAUftrag(2) = aAUftragEpos(2)
+                                aAuftragBrutto(0) = aAuftragNetto(0)
+                                aAuftragBrutto(1) = aAuftragNetto(1)
+                                aAuftragBrutto(2) = aAuftragNetto(2)
                                 'Berechne Brutto aus Versankosten
                                 For I = 0 To 4
                                     Select Case Versand_MWST
                                         Case 1
-                                            aAUftrag_2(I) = aAUftrag_1(I)
-                                            aAUftrag_3(I) = aAUftrag_1(I)
+                                            aVersandNetto0(I) = aVersandkosten(I)
+                                            aVersandBrutto0(I) = aVersandkosten(I)
                                         Case 2
-                                            aAUftrag_4(I) = aAUftrag_1(I)
-                                            aAUftrag_5(I) = aAUftrag_1(I)
+                                            aVersandNetto1(I) = aVersandkosten(I)
+                                            aVersandBrutto1(I) = aVersandkosten(I)
                                         Case 3
-                                            aAUftrag_6(I) = aAUftrag_1(I)
-                                            aAUftrag_7(I) = aAUftrag_1(I)
+                                            aVersandNetto2(I) = aVersandkosten(I)
+                                            aVersandBrutto2(I) = aVersandkosten(I)
                                     End Select
                                 Next
                                 Buchtext = "außerhalb EU-Steuerfrei"
                             Case "5"
-                                aAUftragEpos = SYRINEX_Get_Postionen_from_Auftrag(AuftragsID)
+                                aAuftragNetto = SYRINEX_Get_Postionen_from_Auftrag(AuftragsID)
                                 'Berechne Brutto aus Netto
-                                aAUftrag(0) = aAUftragEpos(0)
-                                aAUftrag(1) = aAUftragEpos(1)
-                                aAUftrag(2) = aAUftragEpos(2)
+                                aAuftragBrutto(0) = aAuftragNetto(0)
+                                aAuftragBrutto(1) = aAuftragNetto(1)
+                                aAuftragBrutto(2) = aAuftragNetto(2)
                                 'Berechne Brutto aus Versankosten
                                 For I = 0 To 4
                                     Select Case Versand_MWST
                                         Case 1
-                                            aAUftrag_2(I) = aAUftrag_1(I)
-                                            aAUftrag_3(I) = aAUftrag_1(I)
+                                            aVersandNetto0(I) = aVersandkosten(I)
+                                            aVersandBrutto0(I) = aVersandkosten(I)
                                         Case 2
-                                            aAUftrag_4(I) = aAUftrag_1(I)
-                                            aAUftrag_5(I) = aAUftrag_1(I)
+                                            aVersandNetto1(I) = aVersandkosten(I)
+                                            aVersandBrutto1(I) = aVersandkosten(I)
                                         Case 3
-                                            aAUftrag_6(I) = aAUftrag_1(I)
-                                            aAUftrag_7(I) = aAUftrag_1(I)
+                                            aVersandNetto2(I) = aVersandkosten(I)
+                                            aVersandBrutto2(I) = aVersandkosten(I)
                                     End Select
                                 Next
                                 Buchtext = "ohne MwSt (Umkehr der Steuerschuld)"
                         End Select
                         ' Folds the fees into the per-rate sums. Only the pair chosen by
                         ' Versand_MWST is non-zero. For example, gross positions of 119.00 at
-                        ' index 0 plus a Porto of 5.95 gross under Versand_MWST 1 give aAUftrag(0)
+                        ' index 0 plus a Porto of 5.95 gross under Versand_MWST 1 give aAuftragBrutto(0)
                         ' = 124.95.
                         For I = 0 To 4
-                            aAUftragEpos(0) = aAUftragEpos(0) + aAUftrag_2(I)
-                            aAUftragEpos(1) = aAUftragEpos(1) + aAUftrag_4(I)
-                            aAUftragEpos(2) = aAUftragEpos(2) + aAUftrag_6(I)
-                            aAUftrag(0) = aAUftrag(0) + aAUftrag_3(I)
-                            aAUftrag(1) = aAUftrag(1) + aAUftrag_5(I)
-                            aAUftrag(2) = aAUftrag(2) + aAUftrag_7(I)
+                            aAuftragNetto(0) = aAuftragNetto(0) + aVersandNetto0(I)
+                            aAuftragNetto(1) = aAuftragNetto(1) + aVersandNetto1(I)
+                            aAuftragNetto(2) = aAuftragNetto(2) + aVersandNetto2(I)
+                            aAuftragBrutto(0) = aAuftragBrutto(0) + aVersandBrutto0(I)
+                            aAuftragBrutto(1) = aAuftragBrutto(1) + aVersandBrutto1(I)
+                            aAuftragBrutto(2) = aAuftragBrutto(2) + aVersandBrutto2(I)
                         Next
                         ' The consolidated amount is the gross total over all three indices, which
                         ' equals the sum of the entry amounts written below.
-                        GesSumme = FormatiereBetrag(aAUftrag(0) + aAUftrag(1) + aAUftrag(2))
+                        GesSumme = FormatiereBetrag(aAuftragBrutto(0) + aAuftragBrutto(1) + aAuftragBrutto(2))
                         Dim AuftragsDatum = ""
                         ' AuftragsDatum stays empty when the order date is not a date, and
                         ' consolidatedDate is then written empty.
@@ -1157,8 +1151,8 @@ Module MdlXMLGernator
                             ' rate of that index. For example, 124.95 at index 0 and 50.00 at
                             ' index 2 give two entries and a consolidated amount of 174.95.
                             For I = 0 To 2
-                                If aAUftrag(I) > 0 Then
-                                    Dim tmp_Summe As String = FormatiereBetrag(aAUftrag(I))
+                                If aAuftragBrutto(I) > 0 Then
+                                    Dim tmp_Summe As String = FormatiereBetrag(aAuftragBrutto(I))
                                     Dim Tax As String = FormatiereBetrag(arrTax(I))
                                     Dim Skonto1 As Boolean = False : Dim Skonto2 As Boolean = False
                                     If IsDate(DR_RUN.Item("SkontoDatum1").ToString) And IsNumeric(DR_RUN.Item("Skonto1")) And IsNumeric(DR_RUN.Item("Tage1")) Then Skonto1 = True
