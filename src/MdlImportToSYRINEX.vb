@@ -131,18 +131,18 @@ Module MdlImportToSYRINEX
         Return Pk
     End Function
     Private Function Insert_Auftrag(QuellTabelle As String, QuellID As String, QuellField As String) As Long
-        Dim Pk As Long = 0, Pos As Integer = 1, AuftragID As String, ArtikelID As String, AuftragsFilter As String, ArtikelFilter As String, ArtikelFilter1 As String, ArtikelFilter2 As String, ArtikelFilter3 As String
+        Dim Pk As Long = 0, Pos As Integer = 1, AuftragArtFeld As String, ArtikelArtFeld As String, AdressFeld As String, ArtikelFeld As String, BezeichnungFeld As String, MengeFeld As String, PreisFeld As String
 
-        AuftragsFilter = Get_InI("ImportFields", "ComboBoxAuftrag1", "", "")
-        ' The INI keys do not follow the parameter order: ComboBoxAuftrag1 supplies the address
-        ' and ComboBoxAuftrag2 supplies the order kind.
-        AuftragID = Get_InI("ImportFields", "ComboBoxAuftrag2", "", "")
+        AdressFeld = Get_InI("ImportFields", "ComboBoxAuftrag1", "", "")
+        ' The INI keys do not follow the parameter order: ComboBoxAuftrag1 names the address field
+        ' and ComboBoxAuftrag2 the order kind field.
+        AuftragArtFeld = Get_InI("ImportFields", "ComboBoxAuftrag2", "", "")
 
-        ArtikelFilter = Get_InI("ImportFields", "ComboBoxArtikel1", "", "")
-        ArtikelID = Get_InI("ImportFields", "ComboBoxArtikel2", "", "")
-        ArtikelFilter1 = Get_InI("ImportFields", "ComboBoxArtikel3", "", "")
-        ArtikelFilter2 = Get_InI("ImportFields", "ComboBoxArtikel4", "", "")
-        ArtikelFilter3 = Get_InI("ImportFields", "ComboBoxArtikel5", "", "")
+        ArtikelFeld = Get_InI("ImportFields", "ComboBoxArtikel1", "", "")
+        ArtikelArtFeld = Get_InI("ImportFields", "ComboBoxArtikel2", "", "")
+        BezeichnungFeld = Get_InI("ImportFields", "ComboBoxArtikel3", "", "")
+        MengeFeld = Get_InI("ImportFields", "ComboBoxArtikel4", "", "")
+        PreisFeld = Get_InI("ImportFields", "ComboBoxArtikel5", "", "")
 
         ' QuellID goes into the IN list without quotes, so it must be numeric.
         If IsNumeric(QuellID) And QuellField <> "" AndAlso QuellTabelle <> "" Then
@@ -160,12 +160,12 @@ Module MdlImportToSYRINEX
                             ' The first row creates the header. If the header fails, Pk stays 0
                             ' and the next row tries again.
                             If Pk = 0 Then
-                                Pk = Insert_Header_Auftrag(ImportReader.Item(If(AuftragID, "")), ImportReader.Item(If(AuftragsFilter, "")))
+                                Pk = Insert_Header_Auftrag(ImportReader.Item(If(AuftragArtFeld, "")), ImportReader.Item(If(AdressFeld, "")))
                                 If Pk > 0 Then
                                     Try
                                         ' The row that created the header also becomes the first
                                         ' item line.
-                                        Insert_Positionen_Auftrag(Pk, AZ(ImportReader.Item(If(AuftragsFilter, "")), "N", ""), Pos, AZ(ImportReader.Item(If(ArtikelFilter, "")), "N", ""), AZ(ImportReader.Item(If(ArtikelID, "")), "N", ""), AZ(ImportReader.Item(If(ArtikelFilter1, "")), "N", ""), AZ(ImportReader.Item(If(ArtikelFilter2, "")), "N", ""), AZ(ImportReader.Item(If(ArtikelFilter3, "")), "N", ""))
+                                        Insert_Positionen_Auftrag(Pk, AZ(ImportReader.Item(If(AdressFeld, "")), "N", ""), Pos, AZ(ImportReader.Item(If(ArtikelFeld, "")), "N", ""), AZ(ImportReader.Item(If(ArtikelArtFeld, "")), "N", ""), AZ(ImportReader.Item(If(BezeichnungFeld, "")), "N", ""), AZ(ImportReader.Item(If(MengeFeld, "")), "N", ""), AZ(ImportReader.Item(If(PreisFeld, "")), "N", ""))
                                         ' A failing insert is reported below and Pos stays; a
                                         ' row that is not numeric still advances Pos.
                                         Pos = Pos + 1
@@ -175,7 +175,7 @@ Module MdlImportToSYRINEX
                                 End If
                             Else
                                 Try
-                                    Insert_Positionen_Auftrag(Pk, AZ(ImportReader.Item(If(AuftragsFilter, "")), "N", ""), Pos, AZ(ImportReader.Item(If(ArtikelFilter, "")), "N", ""), AZ(ImportReader.Item(If(ArtikelID, "")), "N", ""), AZ(ImportReader.Item(If(ArtikelFilter1, "")), "N", ""), AZ(ImportReader.Item(If(ArtikelFilter2, "")), "N", ""), AZ(ImportReader.Item(If(ArtikelFilter3, "")), "N", ""))
+                                    Insert_Positionen_Auftrag(Pk, AZ(ImportReader.Item(If(AdressFeld, "")), "N", ""), Pos, AZ(ImportReader.Item(If(ArtikelFeld, "")), "N", ""), AZ(ImportReader.Item(If(ArtikelArtFeld, "")), "N", ""), AZ(ImportReader.Item(If(BezeichnungFeld, "")), "N", ""), AZ(ImportReader.Item(If(MengeFeld, "")), "N", ""), AZ(ImportReader.Item(If(PreisFeld, "")), "N", ""))
                                     Pos = Pos + 1
                                 Catch ex As Exception
                                     MessageBox.Show(ex.Message, PKtName)

@@ -15,7 +15,7 @@ Public Class FrmSYRINEXImport
             ' The stored Windowsanmeldung flag equals ComboBox1's index: index 0 writes "0" and
             ' index 1 writes "1". Load maps it back the same way, with a missing key treated as
             ' "1".
-            Dim UseWindowsAuth As Boolean = IIf(ComboBox1.SelectedIndex = 0, True, False)
+            Dim UseBenutzerPasswort As Boolean = IIf(ComboBox1.SelectedIndex = 0, True, False)
 
             Write_INI("ImportDB", "Server", TextBoxServer.Text, "")
             Write_INI("ImportDB", "Datenbank", TextBoxDatabase.Text, "")
@@ -25,7 +25,7 @@ Public Class FrmSYRINEXImport
             ' only when it is non-empty.
             Write_INI("ImportDB", "Passwort", Encrypt(TextBoxPasswort.Text), "")
 
-            If UseWindowsAuth = True Then
+            If UseBenutzerPasswort = True Then
                 Write_INI("ImportDB", "Windowsanmeldung", "0", "")
             Else
                 Write_INI("ImportDB", "Windowsanmeldung", "1", "")
@@ -67,7 +67,7 @@ Public Class FrmSYRINEXImport
         ComboBoxFilterUpdate2.SelectedIndex = 0
 
         Dim aPasswort As String
-        Dim sDate = ""
+        Dim sTabelle = ""
         Dim FoundTable As Boolean
 
         Using New CHourGlass(Me)
@@ -94,13 +94,13 @@ Public Class FrmSYRINEXImport
                     TextBoxPasswort.Text = Decrypt(aPasswort)
                 End If
 
-                sDate = Get_InI("ImportDB", "Tabelle", "", "")
+                sTabelle = Get_InI("ImportDB", "Tabelle", "", "")
 
                 ' Index 1 is tested without credentials. Index 0 is tested only when both user
                 ' name and password are filled. A successful test selects the saved table, which
                 ' raises ComboBoxTabellen_SelectedIndexChanged and so loads the mapping.
                 If ComboBox1.SelectedIndex = 1 Then
-                    If TestImportDB(sDate) = True Then
+                    If TestImportDB(sTabelle) = True Then
                         FoundTable = True
                         Exit Sub
                     End If
@@ -109,7 +109,7 @@ Public Class FrmSYRINEXImport
 
                     If TextBoxUserName.Text <> "" And TextBoxPasswort.Text <> "" Then
 
-                        If TestImportDB(sDate) = True Then
+                        If TestImportDB(sTabelle) = True Then
                             FoundTable = True
                             Exit Sub
                         End If
@@ -195,8 +195,8 @@ Public Class FrmSYRINEXImport
     ''' </summary>
     Public Sub Get_Import_Fields(ByVal TabellenName As String)
 
-        Dim UseWindowsAuth As Boolean = IIf(ComboBox1.SelectedIndex = 0, True, False)
-        Dim connstring As String = Get_MSSQLConnectionStrg(TextBoxServer.Text, TextBoxDatabase.Text, TextBoxPort.Text, TextBoxUserName.Text, TextBoxPasswort.Text, UseWindowsAuth)
+        Dim UseBenutzerPasswort As Boolean = IIf(ComboBox1.SelectedIndex = 0, True, False)
+        Dim connstring As String = Get_MSSQLConnectionStrg(TextBoxServer.Text, TextBoxDatabase.Text, TextBoxPort.Text, TextBoxUserName.Text, TextBoxPasswort.Text, UseBenutzerPasswort)
         Dim sSQL = ""
 
         ' With an empty connection string the lists are left unchanged. Errors below are shown,
@@ -220,8 +220,6 @@ Public Class FrmSYRINEXImport
 
                     If VDR.HasRows = True Then
                         While VDR.Read = True
-
-                            VDR(7).ToString()
 
                             If VDR(7).ToString() = "int" Then ComboBoxAuftrag1.Items.Add(VDR(3).ToString())
                             If VDR(7).ToString() = "int" Then ComboBoxAuftrag2.Items.Add(VDR(3).ToString())
@@ -325,8 +323,8 @@ Public Class FrmSYRINEXImport
     ''' </summary>
     Private Function TestImportDB(ByVal Optional Tabelle As String = "") As Boolean
 
-        Dim UseWindowsAuth As Boolean = IIf(ComboBox1.SelectedIndex = 0, True, False)
-        Dim connstring As String = Get_MSSQLConnectionStrg(TextBoxServer.Text, TextBoxDatabase.Text, TextBoxPort.Text, TextBoxUserName.Text, TextBoxPasswort.Text, UseWindowsAuth)
+        Dim UseBenutzerPasswort As Boolean = IIf(ComboBox1.SelectedIndex = 0, True, False)
+        Dim connstring As String = Get_MSSQLConnectionStrg(TextBoxServer.Text, TextBoxDatabase.Text, TextBoxPort.Text, TextBoxUserName.Text, TextBoxPasswort.Text, UseBenutzerPasswort)
         Dim retval = False
         Dim bTabelle = False
 
