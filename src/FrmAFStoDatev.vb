@@ -153,7 +153,7 @@ Public Class FrmAFStoDatev
     Private Sub IconButton2_Click(sender As Object, e As EventArgs) Handles IconButton2.Click
 
         ' Quell Verzeichnis der PDF Daten
-        Dim Mandant As String = TextBox6.Text
+        Dim AlterQuellPfad As String = TextBox6.Text
 
         FolderBrowserDialog1.Description = "Wählen Sie Ihr Verzeichnis aus, in welchem sich die PDF Daten aus Ihrem SYRINEX-Programm befinden."
         Try
@@ -161,9 +161,9 @@ Public Class FrmAFStoDatev
             If FolderBrowserDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
                 TextBox6.Text = FolderBrowserDialog1.SelectedPath
                 If My.Computer.FileSystem.DirectoryExists(TextBox6.Text) Then
-                    If Mandant <> TextBox6.Text Then
-                        If File_Exist(AddBackslash(Mandant, "\") & "SYRINEX-to-DATEV.atd") Then
-                            File_Delete(AddBackslash(Mandant, "\") & "SYRINEX-to-DATEV.atd")
+                    If AlterQuellPfad <> TextBox6.Text Then
+                        If File_Exist(AddBackslash(AlterQuellPfad, "\") & "SYRINEX-to-DATEV.atd") Then
+                            File_Delete(AddBackslash(AlterQuellPfad, "\") & "SYRINEX-to-DATEV.atd")
                         End If
                     End If
                 End If
@@ -208,12 +208,12 @@ Public Class FrmAFStoDatev
 
         Try
             Dim testName As String
-            ' With no entry selected, SQLServer is Nothing and the next line throws, which ends in
+            ' With no entry selected, MandantItem is Nothing and the next line throws, which ends in
             ' the error message below.
-            Dim SQLServer As MyListItem = ComboBox2.SelectedItem
+            Dim MandantItem As MyListItem = ComboBox2.SelectedItem
 
-            Write_INI("MandantSettings" & MyValue, "MandantID", SQLServer.ItemData.ToString, "")
-            Write_SYRINEX_Setting_To_INI(SQLServer.ItemData.ToString, ServerTyp)
+            Write_INI("MandantSettings" & MyValue, "MandantID", MandantItem.ItemData.ToString, "")
+            Write_SYRINEX_Setting_To_INI(MandantItem.ItemData.ToString, ServerTyp)
 
             If My.Computer.FileSystem.DirectoryExists(TextBox6.Text) Then
 
@@ -240,7 +240,7 @@ Public Class FrmAFStoDatev
                         WriteFolderSettings("Settings", "Version", PKtName, ExportSettingsPath)
                         WriteFolderSettings("MandantSettings", "Mandant", MyValue, ExportSettingsPath)
                         WriteFolderSettings("MandantSettings", "MandantName", ComboBox2.Text, ExportSettingsPath)
-                        WriteFolderSettings("MandantSettings", "MandantID", SQLServer.ItemData.ToString, ExportSettingsPath)
+                        WriteFolderSettings("MandantSettings", "MandantID", MandantItem.ItemData.ToString, ExportSettingsPath)
                         WriteFolderSettings("MandantSettings", "Source", TextBox6.Text, ExportSettingsPath)
                         WriteFolderSettings("MandantSettings", "Target", TextBox7.Text, ExportSettingsPath)
                         WriteFolderSettings("MandantSettings", "Beraternummer", TextBox9.Text, ExportSettingsPath)
@@ -255,7 +255,7 @@ Public Class FrmAFStoDatev
                         WriteFolderSettings("MandantSettings", "Ablage", ComboBox5.SelectedIndex, ExportSettingsPath)
 
                         ' Runs after all folder keys are written, so it adds to a complete file.
-                        Append_SYRINEX_Setting_To_INI(SQLServer.ItemData.ToString, AddBackslash(ExportSettingsPath, "\") & PKtName & ".atd")
+                        Append_SYRINEX_Setting_To_INI(MandantItem.ItemData.ToString, AddBackslash(ExportSettingsPath, "\") & PKtName & ".atd")
 
                         ' Source reaches the INI only after the folder file is written. If the
                         ' folder is missing, the stored Source is left unchanged.
