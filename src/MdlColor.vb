@@ -31,8 +31,8 @@ Public Module MdlColor
 
     Public DarkFormColor As Drawing.Color = MyRGBColors.Q7Gray
 
-    Public DarkHighDarkTextBackColor As Drawing.Color = Color.AntiqueWhite
-    Public DarkHighDarkTextForeColor As Drawing.Color = Color.Black
+    Public DarkHighLightTextBackColor As Drawing.Color = Color.AntiqueWhite
+    Public DarkHighLightTextForeColor As Drawing.Color = Color.Black
 
     Public DarkIconColor As Drawing.Color = Color.DimGray
     Public DarkListView1BackColor As Drawing.Color = Color.White
@@ -141,7 +141,7 @@ Public Module MdlColor
 
         ' The walk yields the form first, then every nested control, parent before children. Each
         ' control passes through the type chain below once.
-        For Each c In FindControlRecursive(cList, CType(Frm, Control))
+        For Each c In FindControlRecursive(cList, Frm)
             Ctl = c
 
             If Len(MyExcludeControls) > 0 Then
@@ -179,16 +179,16 @@ Public Module MdlColor
                             .FlatAppearance.BorderSize = 0
                             ' The navigation buttons keep the same hover and press colour in both
                             ' themes. Only the idle colours follow the theme.
-                            CType(Ctl, Button).FlatAppearance.MouseDownBackColor = MyRGBColors.MouseHover
-                            CType(Ctl, Button).FlatAppearance.MouseOverBackColor = MyRGBColors.MouseHover
+                            .FlatAppearance.MouseDownBackColor = MyRGBColors.MouseHover
+                            .FlatAppearance.MouseOverBackColor = MyRGBColors.MouseHover
                         Else
                             .IconColor = LightButtonForeColor
                             .BackColor = LightButtonBackcolor
                             .ForeColor = LightButtonForeColor
                             .FlatStyle = System.Windows.Forms.FlatStyle.Flat
                             .FlatAppearance.BorderSize = 0
-                            CType(Ctl, Button).FlatAppearance.MouseDownBackColor = MyRGBColors.MouseHover
-                            CType(Ctl, Button).FlatAppearance.MouseOverBackColor = MyRGBColors.MouseHover
+                            .FlatAppearance.MouseDownBackColor = MyRGBColors.MouseHover
+                            .FlatAppearance.MouseOverBackColor = MyRGBColors.MouseHover
                         End If
                     End With
                 End If
@@ -282,16 +282,16 @@ Public Module MdlColor
                         .FlatAppearance.BorderSize = 0
                         ' Other icon buttons are transparent at rest, on hover and on press, so
                         ' they never show a background of their own.
-                        CType(Ctl, Button).FlatAppearance.MouseDownBackColor = Color.Transparent
-                        CType(Ctl, Button).FlatAppearance.MouseOverBackColor = Color.Transparent
+                        .FlatAppearance.MouseDownBackColor = Color.Transparent
+                        .FlatAppearance.MouseOverBackColor = Color.Transparent
                     Else
                         .IconColor = LightButtonForeColor
                         .BackColor = Color.Transparent
                         .ForeColor = LightControlsForeColor
                         .FlatStyle = System.Windows.Forms.FlatStyle.Flat
                         .FlatAppearance.BorderSize = 0
-                        CType(Ctl, Button).FlatAppearance.MouseDownBackColor = Color.Transparent
-                        CType(Ctl, Button).FlatAppearance.MouseOverBackColor = Color.Transparent
+                        .FlatAppearance.MouseDownBackColor = Color.Transparent
+                        .FlatAppearance.MouseOverBackColor = Color.Transparent
                     End If
                 End With
             ElseIf Ctl.GetType Is GetType(FontAwesome.Sharp.IconPictureBox) Then
@@ -447,16 +447,16 @@ Public Module MdlColor
                         ' still set but is not drawn while BorderSize is 0.
                         .FlatAppearance.BorderSize = 0
                         .FlatStyle = System.Windows.Forms.FlatStyle.Flat
-                        CType(Ctl, Button).FlatAppearance.MouseDownBackColor = MyRGBColors.MouseHover
-                        CType(Ctl, Button).FlatAppearance.MouseOverBackColor = MyRGBColors.MouseHover
+                        .FlatAppearance.MouseDownBackColor = MyRGBColors.MouseHover
+                        .FlatAppearance.MouseOverBackColor = MyRGBColors.MouseHover
                     Else
                         .ForeColor = LightButtonForeColor
                         .BackColor = LightButtonBackcolor
                         .FlatAppearance.BorderColor = LightButtonBorderColor
                         .FlatAppearance.BorderSize = 0
                         .FlatStyle = System.Windows.Forms.FlatStyle.Flat
-                        CType(Ctl, Button).FlatAppearance.MouseDownBackColor = MyRGBColors.MouseHover
-                        CType(Ctl, Button).FlatAppearance.MouseOverBackColor = MyRGBColors.MouseHover
+                        .FlatAppearance.MouseDownBackColor = MyRGBColors.MouseHover
+                        .FlatAppearance.MouseOverBackColor = MyRGBColors.MouseHover
                     End If
                 End With
             End If

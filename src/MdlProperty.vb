@@ -42,7 +42,7 @@ Module MdlProperty
                         '' Wenn das Control vom angegebenen Typ ist
                         If (oControl.GetType().Equals(t)) Then
                             '' Eigenschaft festlegen
-                            oControl.GetType().GetProperty(thePropName).SetValue(oControl, CType(thePropVal, Object), Nothing)
+                            oControl.GetType().GetProperty(thePropName).SetValue(oControl, thePropVal, Nothing)
                         End If
                     End If
                 End If
@@ -66,7 +66,7 @@ Module MdlProperty
                         SetAllControlsPropVal(oControl, thePropName, thePropVal)
                     Else
                         '' Eigenschaft festlegen
-                        oControl.GetType().GetProperty(thePropName).SetValue(oControl, CType(thePropVal, Object), Nothing)
+                        oControl.GetType().GetProperty(thePropName).SetValue(oControl, thePropVal, Nothing)
                     End If
                 End If
             Next
