@@ -35,11 +35,11 @@ Module MdlOutlook
 
 
     ''' <summary>
-    ''' OlItemType values. 1 is the appointment item and 3 the task item.
+    ''' OlItemType values.
     ''' </summary>
-    Public olEmailItem As Integer = 0
-    Public olKalendarItem As Integer = 1
+    Public olMailItem As Integer = 0
+    Public olAppointmentItem As Integer = 1
     Public olContactItem As Integer = 2
-    Public olAufgabenItem As Integer = 3
+    Public olTaskItem As Integer = 3
 
 End Module

@@ -24,7 +24,7 @@ Public Module SendMail
 
                 olApp = CreateObject("Outlook.Application")
 
-                olMsg = olApp.CreateItem(0)
+                olMsg = olApp.CreateItem(olMailItem)
 
                 olMsg.Recipients.Add(HauptAdresse).Type = 1 'TO
 
@@ -100,7 +100,7 @@ Public Module SendMail
 
                 olApp = CreateObject("Outlook.Application")
 
-                olMsg = olApp.CreateItem(0)
+                olMsg = olApp.CreateItem(olMailItem)
 
                 olMsg.Recipients.Add(Empfaenger).Type = 1 'TO
 
