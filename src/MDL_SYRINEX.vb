@@ -660,7 +660,7 @@ Module MDL_SYRINEX
     ''' non-numeric Artikel, Anzahl or Preis are ignored.
     ''' </summary>
     Public Function SYRINEX_Get_Postionen_from_Auftrag(ByVal AuftragsID As String) As Array
-        Dim arrArtikel(2) As Double
+        Dim arrSummen(2) As Double
         Dim arrArtikelInfo() As String
 
         ' ODBC Verbindungsstring
@@ -695,7 +695,7 @@ Module MDL_SYRINEX
                                 ' Art decides the sign. 0, 2 and 10 add Anzahl*Preis, 6 and 11
                                 ' subtract it, 7 and 13 are skipped, and every other Art adds.
                                 ' Example: key-1 lines of 2×10 (Art 0) and 1×5 (Art 6) leave
-                                ' arrArtikel(0) = 15.
+                                ' arrSummen(0) = 15.
                                 Select Case myReader("Art")
                                     Case 0, 2, 10
                                         ' arrArtikelInfo(0) is the article's tax key. Keys 1, 2
@@ -703,21 +703,21 @@ Module MDL_SYRINEX
                                         ' or no numeric key contributes nothing.
                                         Select Case arrArtikelInfo(0)
                                             Case 1
-                                                arrArtikel(0) = arrArtikel(0) + myReader("Anzahl") * myReader("Preis")
+                                                arrSummen(0) = arrSummen(0) + myReader("Anzahl") * myReader("Preis")
                                             Case 2
-                                                arrArtikel(1) = arrArtikel(1) + myReader("Anzahl") * myReader("Preis")
+                                                arrSummen(1) = arrSummen(1) + myReader("Anzahl") * myReader("Preis")
                                             Case 3
-                                                arrArtikel(2) = arrArtikel(2) + myReader("Anzahl") * myReader("Preis")
+                                                arrSummen(2) = arrSummen(2) + myReader("Anzahl") * myReader("Preis")
                                         End Select
 
                                     Case 6, 11 'Negative Positionen
                                         Select Case arrArtikelInfo(0)
                                             Case 1
-                                                arrArtikel(0) = arrArtikel(0) - (myReader("Anzahl") * myReader("Preis"))
+                                                arrSummen(0) = arrSummen(0) - (myReader("Anzahl") * myReader("Preis"))
                                             Case 2
-                                                arrArtikel(1) = arrArtikel(1) - (myReader("Anzahl") * myReader("Preis"))
+                                                arrSummen(1) = arrSummen(1) - (myReader("Anzahl") * myReader("Preis"))
                                             Case 3
-                                                arrArtikel(2) = arrArtikel(2) - (myReader("Anzahl") * myReader("Preis"))
+                                                arrSummen(2) = arrSummen(2) - (myReader("Anzahl") * myReader("Preis"))
                                         End Select
 
                                     Case 7, 13 'Nur Info
@@ -725,11 +725,11 @@ Module MDL_SYRINEX
                                     Case Else
                                         Select Case arrArtikelInfo(0)
                                             Case 1
-                                                arrArtikel(0) = arrArtikel(0) + (myReader("Anzahl") * myReader("Preis"))
+                                                arrSummen(0) = arrSummen(0) + (myReader("Anzahl") * myReader("Preis"))
                                             Case 2
-                                                arrArtikel(1) = arrArtikel(1) + (myReader("Anzahl") * myReader("Preis"))
+                                                arrSummen(1) = arrSummen(1) + (myReader("Anzahl") * myReader("Preis"))
                                             Case 3
-                                                arrArtikel(2) = arrArtikel(2) + (myReader("Anzahl") * myReader("Preis"))
+                                                arrSummen(2) = arrSummen(2) + (myReader("Anzahl") * myReader("Preis"))
                                         End Select
                                 End Select
                             End If
@@ -750,7 +750,7 @@ Module MDL_SYRINEX
 
         End If
 
-        Return arrArtikel
+        Return arrSummen
     End Function
 
     Public Function SYRINEX_Get_CurrencyCode(ByVal Wert As String, DefaultValue As String) As String
@@ -833,7 +833,7 @@ Module MDL_SYRINEX
         Dim MyConnection As OdbcConnection
 
         Dim strSelect As String
-        Dim Bezeichnung As String = ""
+        Dim Einstellungen As String = ""
 
         If IsNumeric(Mandant) Then
 
@@ -856,7 +856,7 @@ Module MDL_SYRINEX
                         While myReader.Read()
                             ' Zusatz2 holds the INI text for the client. A NULL value cannot
                             ' convert to String, the exception is swallowed, and "" is returned.
-                            Bezeichnung = myReader("Zusatz2")
+                            Einstellungen = myReader("Zusatz2")
                         End While
                     End If
 
@@ -873,7 +873,7 @@ Module MDL_SYRINEX
             End Try
         End If
 
-        Return Bezeichnung
+        Return Einstellungen
     End Function
 
     Public Function Write_SYRINEX_Setting_To_INI(Mandant As String, Optional ServerTyp As Integer = 0) As Boolean
