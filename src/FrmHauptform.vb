@@ -778,12 +778,12 @@ Public Class FrmHauptform
                     ' When several rows match, the status of the last row is returned.
                     While MyDBReader.Read()
                         Dim NowFileName As String
-                        Dim NowFileExstension As String
+                        Dim NowFileExtension As String
                         NowFileName = System.IO.Path.GetFileNameWithoutExtension(FileName)
                         ' The ZIP is named after the PDF's base name, e.g. "R1000.pdf" becomes
                         ' "R1000.zip" in TargetPath.
                         TarGetFileName = AddBackslash(TargetPath, "\") & NowFileName & ".zip"
-                        NowFileExstension = System.IO.Path.GetExtension(FileName)
+                        NowFileExtension = System.IO.Path.GetExtension(FileName)
 
                         ' An existing ZIP of that name means the PDF was already transferred. It
                         ' is skipped and reported as "ERROR: ZipFile bereits erstellt", never
@@ -813,11 +813,11 @@ Public Class FrmHauptform
                             ' Datev-Variante "0" selects the receivable-ledger XML pair; any other
                             ' INI value selects the invoice pair.
                             If MyBelegArt = 0 Then
-                                DatenXmlErstellt = MdlXMLGernator.Create_ReceivableLedger_XML(TempXMLDateiName, MyDBReader("Auftrag").ToString, Versand_MWST)
-                                DokumentXmlErstellt = MdlXMLGernator.Create_ReceivableLedger_Document_XML(ErstellDatum, TempDocumentXMLDatei, NowFileName, NowFileExstension, Mandant)
+                                DatenXmlErstellt = MdlXMLGenerator.Create_ReceivableLedger_XML(TempXMLDateiName, MyDBReader("Auftrag").ToString, Versand_MWST)
+                                DokumentXmlErstellt = MdlXMLGenerator.Create_ReceivableLedger_Document_XML(ErstellDatum, TempDocumentXMLDatei, NowFileName, NowFileExtension, Mandant)
                             Else
-                                DatenXmlErstellt = MdlXMLGernator.Create_Invoice_XML(TempXMLDateiName, MyDBReader("Auftrag").ToString, Versand_MWST)
-                                DokumentXmlErstellt = MdlXMLGernator.Create_Invoice_Dokument_XML(ErstellDatum, TempDocumentXMLDatei, NowFileName, NowFileExstension, Mandant)
+                                DatenXmlErstellt = MdlXMLGenerator.Create_Invoice_XML(TempXMLDateiName, MyDBReader("Auftrag").ToString, Versand_MWST)
+                                DokumentXmlErstellt = MdlXMLGenerator.Create_Invoice_Dokument_XML(ErstellDatum, TempDocumentXMLDatei, NowFileName, NowFileExtension, Mandant)
 
                             End If
                             PdfKopiert = MyFileCopy(FileName, TempPDFFileName)
@@ -931,7 +931,7 @@ Public Class FrmHauptform
             If CancelRunning Then Exit For
             With oFile
                 strg = .DirectoryName & "\" & .Name
-                Dim Extension As String = UCase(Get_FileExstension(strg))
+                Dim Extension As String = UCase(Get_FileExtension(strg))
                 If Extension = ".PDF" Then
                     If Not FindSearchPathListview(ListView1, strg, Mandant) Then
                         AddListviewEntry(Mandant, .DirectoryName & "\" & .Name)
@@ -1347,7 +1347,7 @@ Public Class FrmHauptform
 
                         FileBaseName = System.IO.Path.GetFileNameWithoutExtension(FileName)
 
-                        Dim FileExstension = System.IO.Path.GetExtension(FileName)
+                        Dim FileExtension = System.IO.Path.GetExtension(FileName)
                         ServerTyp = Get_ServerTyp()
                         myWhere = Get_WhereStrg(Mandant, MyMandantId, FileBaseName, ServerTyp)
                         If ServerTyp = 0 Then

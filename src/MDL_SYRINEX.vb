@@ -12,7 +12,7 @@ Module MDL_SYRINEX
     ''' </summary>
     Public Function Generate_FileName(Vorlage As String, DZ As OdbcDataReader) As String
 
-        Dim myAuftragArt = SYRINEX_Get_AutragArten(DZ("Art"))
+        Dim myAuftragArt = SYRINEX_Get_AuftragArten(DZ("Art"))
 
         Dim DateiName = Replace(Vorlage, "{Tbl_AuftragArt.Bezeichnung}", myAuftragArt)
         DateiName = Replace(DateiName, "{TBL_Auftrag.Vorgangsnummer}", DZ("Vorgangsnummer")) & ".pdf"
@@ -294,7 +294,7 @@ Module MDL_SYRINEX
         Return myReturn
     End Function
 
-    Public Function SYRINEX_Get_AutragArten(Art As String) As String
+    Public Function SYRINEX_Get_AuftragArten(Art As String) As String
         ' ODBC Verbindungsstring
         Dim MyConnection As OdbcConnection
 
@@ -659,7 +659,7 @@ Module MDL_SYRINEX
     ''' AuftragsID is not numeric, no positions exist, or the query fails. Positions with a
     ''' non-numeric Artikel, Anzahl or Preis are ignored.
     ''' </summary>
-    Public Function SYRINEX_Get_Postionen_from_Auftrag(ByVal AuftragsID As String) As Array
+    Public Function SYRINEX_Get_Positionen_from_Auftrag(ByVal AuftragsID As String) As Array
         Dim arrSummen(2) As Double
         Dim arrArtikelInfo() As String
 

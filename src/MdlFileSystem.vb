@@ -194,7 +194,7 @@ Module MdlFileSystem
     ''' <summary>
     ''' The extension with its dot, e.g. ".pdf".
     ''' </summary>
-    Public Function Get_FileExstension(File As String) As String
+    Public Function Get_FileExtension(File As String) As String
         Return System.IO.Path.GetExtension(File)
     End Function
 

@@ -83,19 +83,19 @@ Module MdlStringFunction
     ''' <summary>
     ''' Empty text counts as all digits; otherwise every character must be 0 to 9.
     ''' </summary>
-    Public Function IsAllNummeric(lzStr As String) As Boolean
-        IsAllNummeric = False
+    Public Function IsAllNumeric(lzStr As String) As Boolean
+        IsAllNumeric = False
         If Len(lzStr) > 0 Then
             For nCount = 1 To Len(lzStr)
                 If Mid(lzStr, nCount, 1) Like "[1234567890]" Then
-                    IsAllNummeric = True
+                    IsAllNumeric = True
                 Else
-                    IsAllNummeric = False
+                    IsAllNumeric = False
                     Exit For
                 End If
             Next
         Else
-            IsAllNummeric = True
+            IsAllNumeric = True
         End If
     End Function
 
@@ -115,7 +115,7 @@ Module MdlStringFunction
         Else
             Try
                 If Art = "+" Then   'Numme rim Lable vorhanden
-                    If IsAllNummeric(OldNumber) Then
+                    If IsAllNumeric(OldNumber) Then
                         nLenNumber = Len(OldNumber)
                         lzNumber = OldNumber
                         lzNumber += 1
@@ -167,7 +167,7 @@ Module MdlStringFunction
                         End If
                     End If
                 Else
-                    If IsAllNummeric(OldNumber) Then
+                    If IsAllNumeric(OldNumber) Then
                         nLenNumber = Len(OldNumber)
                         lzNumber = OldNumber
                         lzNumber -= 1

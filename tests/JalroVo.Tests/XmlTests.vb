@@ -6,7 +6,7 @@ Public Class XmlTests
     Private Shared Function Ledger(Steuer As Integer) As XDocument
         Dim Nummer = Syrinex.Auftrag("L" & Steuer, Steuer, Porto:=5)
         Dim Datei = Path.Combine(Ui.Einstellungen, "ledger.xml")
-        Assert.True(MdlXMLGernator.Create_ReceivableLedger_XML(Datei, CStr(Nummer), 1))
+        Assert.True(MdlXMLGenerator.Create_ReceivableLedger_XML(Datei, CStr(Nummer), 1))
         Return XDocument.Load(Datei)
     End Function
 
@@ -35,7 +35,7 @@ Public Class XmlTests
                    Syrinex.Hauptform()
                    Dim Nummer = Syrinex.Auftrag("I1", 2, Porto:=5)
                    Dim Datei = Path.Combine(Ui.Einstellungen, "invoice.xml")
-                   Assert.True(MdlXMLGernator.Create_Invoice_XML(Datei, CStr(Nummer), 1))
+                   Assert.True(MdlXMLGenerator.Create_Invoice_XML(Datei, CStr(Nummer), 1))
                    Dim Doc = XDocument.Load(Datei)
                    Dim Zeilen = Doc.Descendants().Where(Function(e) e.Name.LocalName = "price_line_amount").Select(Function(e) e.Attribute("gross_price_line_amount").Value & "/" & e.Attribute("tax").Value).ToList()
                    Assert.Equal({"119.00/19.00", "10.70/7.00", "5.95/19.00"}, Zeilen)
@@ -48,7 +48,7 @@ Public Class XmlTests
                    ' An article without a tax key fails the invoice instead of cutting it short.
                    Ui.Sql("INSERT INTO Artikel VALUES (3, '1003', 'Frei', NULL, 1, 1)")
                    Ui.Sql("INSERT INTO Positionen (Auftrag, Artikel, Art, Pos, PBezeichnung, Anzahl, Preis) VALUES (" & Nummer & ", 3, 0, 3, 'Frei', 1, 1)")
-                   Assert.False(MdlXMLGernator.Create_Invoice_XML(Datei, CStr(Nummer), 1))
+                   Assert.False(MdlXMLGenerator.Create_Invoice_XML(Datei, CStr(Nummer), 1))
                End Sub)
     End Sub
 

@@ -1,4 +1,4 @@
-Module MdlXMLGernator
+Module MdlXMLGenerator
     ''' <summary>
     ''' Writes the archive descriptor for an outgoing invoice data file. Returns True only after the
     ''' whole XML has been written and closed. Returns False if an existing file at FileName could
@@ -959,10 +959,10 @@ Module MdlXMLGernator
                         ' with an amount of zero.
                         Select Case DR_RUN.Item("Steuer").ToString
                             Case "1" 'Rechnung MWST inkl.
-                                ' SYRINEX_Get_Postionen_from_Auftrag must return at least three
+                                ' SYRINEX_Get_Positionen_from_Auftrag must return at least three
                                 ' per-rate sums, which are read as gross here. For example, 119.00
                                 ' at a rate of 19 gives net 100.00.
-                                aAuftragBrutto = SYRINEX_Get_Postionen_from_Auftrag(AuftragsID)
+                                aAuftragBrutto = SYRINEX_Get_Positionen_from_Auftrag(AuftragsID)
                                 'Berechne Netto aus Brutto
                                 aAuftragNetto(0) = aAuftragBrutto(0) / (1 + (arrTax(0) / 100))
                                 aAuftragNetto(1) = aAuftragBrutto(1) / (1 + (arrTax(1) / 100))
@@ -988,7 +988,7 @@ Module MdlXMLGernator
                             Case "2" 'Rechnung MWST zzgl.
                                 ' Steuer 2 reads the sums as net and adds the tax: 100.00 at a
                                 ' rate of 19 gives gross 119.00.
-                                aAuftragNetto = SYRINEX_Get_Postionen_from_Auftrag(AuftragsID)
+                                aAuftragNetto = SYRINEX_Get_Positionen_from_Auftrag(AuftragsID)
                                 'Berechne Brutto aus Netto
                                 aAuftragBrutto(0) = aAuftragNetto(0) * (1 + (arrTax(0) / 100))
                                 aAuftragBrutto(1) = aAuftragNetto(1) * (1 + (arrTax(1) / 100))
@@ -1011,7 +1011,7 @@ Module MdlXMLGernator
                             Case "3" 'Innerhalb EU steuerfei
                                 ' In the tax-free cases net is copied to gross, and the fees go
                                 ' unchanged into both arrays of their pair.
-                                aAuftragNetto = SYRINEX_Get_Postionen_from_Auftrag(AuftragsID)
+                                aAuftragNetto = SYRINEX_Get_Positionen_from_Auftrag(AuftragsID)
                                 'Berechne Brutto aus Netto
                                 aAuftragBrutto(0) = aAuftragNetto(0)
                                 aAuftragBrutto(1) = aAuftragNetto(1)
@@ -1032,7 +1032,7 @@ Module MdlXMLGernator
                                 Next
                                 Buchtext = "innerhalb EU-Steuerfrei"
                             Case "4"
-                                aAuftragNetto = SYRINEX_Get_Postionen_from_Auftrag(AuftragsID)
+                                aAuftragNetto = SYRINEX_Get_Positionen_from_Auftrag(AuftragsID)
                                 'Berechne Brutto aus Netto
                                 aAuftragBrutto(0) = aAuftragNetto(0)
                                 aAuftragBrutto(1) = aAuftragNetto(1)
@@ -1053,7 +1053,7 @@ Module MdlXMLGernator
                                 Next
                                 Buchtext = "außerhalb EU-Steuerfrei"
                             Case "5"
-                                aAuftragNetto = SYRINEX_Get_Postionen_from_Auftrag(AuftragsID)
+                                aAuftragNetto = SYRINEX_Get_Positionen_from_Auftrag(AuftragsID)
                                 'Berechne Brutto aus Netto
                                 aAuftragBrutto(0) = aAuftragNetto(0)
                                 aAuftragBrutto(1) = aAuftragNetto(1)
