@@ -238,7 +238,7 @@ Public Class FrmHauptform
     ''' caught inside and gives False. Update_SYRINEX_Datenbank logs the statement based on this
     ''' result.
     ''' </summary>
-    Private Function ExeCuteQuery(SQLStrg As String) As Boolean
+    Private Function ExecuteQuery(SQLStrg As String) As Boolean
         Dim rVal As Boolean = False
         Try
             Dim MyDBCon As OdbcConnection
@@ -728,7 +728,7 @@ Public Class FrmHauptform
         Dim MyRetVal As String = ""
         Dim ErstellDatum As String
         Dim TempPDFFileName As String
-        Dim TarGetFileName As String
+        Dim TargetFileName As String
         Dim TempXMLDateiName As String
         Dim TempDocumentXMLDatei As String
         Dim TempOriginalPDFFileName As String
@@ -782,13 +782,13 @@ Public Class FrmHauptform
                         NowFileName = System.IO.Path.GetFileNameWithoutExtension(FileName)
                         ' The ZIP is named after the PDF's base name, e.g. "R1000.pdf" becomes
                         ' "R1000.zip" in TargetPath.
-                        TarGetFileName = AddBackslash(TargetPath, "\") & NowFileName & ".zip"
+                        TargetFileName = AddBackslash(TargetPath, "\") & NowFileName & ".zip"
                         NowFileExtension = System.IO.Path.GetExtension(FileName)
 
                         ' An existing ZIP of that name means the PDF was already transferred. It
                         ' is skipped and reported as "ERROR: ZipFile bereits erstellt", never
                         ' overwritten.
-                        If Not System.IO.File.Exists(TarGetFileName) Then
+                        If Not System.IO.File.Exists(TargetFileName) Then
                             ' Period date for the document XML, in this order: Vorgangsdatum, else
                             ' Buchdatum, else the PDF's file timestamp. It is reduced to year and
                             ' month below.
@@ -835,7 +835,7 @@ Public Class FrmHauptform
                                         If System.IO.File.Exists(TempPDFFileName) Then DatevZip.AddFile(TempPDFFileName, "")
                                         If System.IO.File.Exists(TempDocumentXMLDatei) Then DatevZip.AddFile(TempDocumentXMLDatei, "")
                                         If System.IO.File.Exists(TempXMLDateiName) Then DatevZip.AddFile(TempXMLDateiName, "")
-                                        DatevZip.Save(TarGetFileName)
+                                        DatevZip.Save(TargetFileName)
                                     End Using
 
 
@@ -846,7 +846,7 @@ Public Class FrmHauptform
                                 End Try
                                 ' Success is judged by the ZIP existing afterwards, not by the
                                 ' Save call. A failing Save is only logged above.
-                                If System.IO.File.Exists(TarGetFileName) Then
+                                If System.IO.File.Exists(TargetFileName) Then
 
 
                                     ' Ablage decides what happens to the source PDF once the ZIP
@@ -1162,7 +1162,7 @@ Public Class FrmHauptform
 
         If SQLStrg <> "" Then
 
-            MyRVal = ExeCuteQuery(SQLStrg)
+            MyRVal = ExecuteQuery(SQLStrg)
 
             If MyRVal Then
                 WriteUpdateLogFile(SQLStrg)

@@ -34,7 +34,7 @@ Module MdlDefinitionen
     Public TabFLD() As DefFelder, TabstribStyle As Integer, TabVAR() As DefFelder, TaskbarEnable As Boolean, TelefonOutFormat As String, TerminWarner As Boolean, Testmode As Boolean, TicketSystem As Boolean, Titel As String, TmpEmailPath As String, ToolTipps As Boolean, TrialVers As Boolean
     Public UseIniPathForDocuments As Boolean, UseOutlookCalendar As Boolean, UseProjectSystem As Boolean, UserDocumentPath As String, UserSecurity As Boolean, UserTelefonDialer As Boolean, USER_PDF_PASSWD As Boolean, UseSerialNumbers As Boolean, UseStandartFont As Boolean, USE_EXTERNAL_PDF As Boolean, USE_PDF_SCHUTZ As Boolean
     Public VBasic As Boolean, VermietSystem As Boolean
-    Public WindowsUserNamen As String, WriteUserHsitory As Boolean
+    Public WindowsUserNamen As String, WriteUserHistory As Boolean
     Public Zeichenlänge As Integer
 
     ''' <summary>
@@ -207,7 +207,7 @@ Module MdlDefinitionen
     End Structure
 
 #End Region
-#Region "Firmenbezeichnug"
+#Region "Firmenbezeichnung"
     Structure DefBelege
         Dim Aktiv As Integer
         Dim Aktivität As Boolean
@@ -241,7 +241,7 @@ Module MdlDefinitionen
         Dim SchlussTextArt As Integer
         Dim Tausender As Boolean
         Dim TicketSystem As Boolean
-        Dim Tpye_Absender As Integer 'Absenderkonto
+        Dim Type_Absender As Integer 'Absenderkonto
         Dim Type_Email As Integer
         Dim VermietSystem As Boolean
         Dim Versand As Boolean
