@@ -1449,7 +1449,7 @@ Public Class FrmHauptform
                 Dim MyDBCon As OdbcConnection
                 Dim MyDBCom As OdbcCommand
                 Dim MyDBReader As OdbcDataReader
-                        MyDBCon = New OdbcConnection(RunConnectionStrg)
+                MyDBCon = New OdbcConnection(RunConnectionStrg)
                 MyDBCon.Open()
 
                 Try
